@@ -367,10 +367,11 @@ Public Class CWordListActivity
             If Zoom < 0.3 Then Zoom = 0.5
             Display.picPage.Width = CInt(DocumentProperties.BoundsWidth * Zoom)
             Display.picPage.Height = CInt(DocumentProperties.BoundsHeight * Zoom)
-            ' A new 24-bit bitmap replaces the page image on every call. PageGraphics is bound
+            ' A new 32-bit RGB bitmap replaces the page image on every call (Mono does not show
+            ' drawing done on a 24-bit one after it is assigned). PageGraphics is bound
             ' to it here, and ReDrawPage draws through PageGraphics, so DrawPage must run at
             ' least once before ReDrawPage.
-            Display.picPage.Image = New Bitmap(Display.picPage.Width, Display.picPage.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
+            Display.picPage.Image = New Bitmap(Display.picPage.Width, Display.picPage.Height, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
             PageGraphics = Graphics.FromImage(Display.picPage.Image)
 
             ' Clamps to the last page so that Pages.Item below stays in range after pages are

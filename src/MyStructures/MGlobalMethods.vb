@@ -7,7 +7,7 @@ Imports System.Reflection
 Imports PrintAdjust
 
 Namespace MyStructures
-Structure WizardOptions
+Public Structure WizardOptions
     Dim ActivityName As String
     Dim ShowWordBank As Boolean
     Dim WorksheetTitle As String

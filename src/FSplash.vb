@@ -1,0 +1,12 @@
+''' <summary>
+''' Plain borderless splash shown by MStart while the workspace loads.
+''' </summary>
+Public Class FSplash : Inherits System.Windows.Forms.Form
+
+    Public Sub New()
+        MyBase.New()
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+    End Sub
+
+End Class

@@ -1,0 +1,59 @@
+Imports System.IO
+
+''' <summary>
+''' New Crossword Wizard: worksheet title, word bank yes/no and word list file. Options is
+''' filled when OK is clicked.
+''' </summary>
+Public Class FWizard : Inherits System.Windows.Forms.Form
+
+    Private m_strModuleName As String = "FWizard"
+    Private _strFolder As String = String.Empty
+
+    Public Sub New()
+        MyBase.New()
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+    End Sub
+
+    Private _options As MyStructures.WizardOptions
+    Public ReadOnly Property Options() As MyStructures.WizardOptions
+        Get
+            Return _options
+        End Get
+    End Property
+
+    Private Sub FWizard_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Try
+            _strFolder = MStart.Workspace.AppSettings.WordListsFolder
+            lstWordLists.Items.Clear()
+            If Not String.IsNullOrEmpty(_strFolder) AndAlso Directory.Exists(_strFolder) Then
+                Dim arrFiles() As String = Directory.GetFiles(_strFolder, "*.xml")
+                Dim arrNames(arrFiles.Length - 1) As String
+                For i As Integer = 0 To arrFiles.Length - 1
+                    arrNames(i) = Path.GetFileName(arrFiles(i))
+                Next
+                Array.Sort(arrNames, StringComparer.OrdinalIgnoreCase)
+                lstWordLists.Items.AddRange(arrNames)
+            End If
+            If lstWordLists.Items.Count > 0 Then lstWordLists.SelectedIndex = 0
+        Catch ex As Exception
+            MExceptionHandler.HandleException(m_strModuleName, ex)
+        End Try
+    End Sub
+
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        Try
+            _options.ActivityName = "Crossword"
+            _options.WorksheetTitle = txtTitle.Text
+            _options.ShowWordBank = chkWordBank.Checked
+            If lstWordLists.SelectedIndex >= 0 Then
+                _options.DataFilePath = Path.Combine(_strFolder, lstWordLists.SelectedItem.ToString)
+            Else
+                _options.DataFilePath = String.Empty
+            End If
+        Catch ex As Exception
+            MExceptionHandler.HandleException(m_strModuleName, ex)
+        End Try
+    End Sub
+
+End Class
