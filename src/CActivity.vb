@@ -228,7 +228,7 @@ Public Class CActivity
     ''' <summary>Picks a random line of the quotations file beside the program for the footer.</summary>
     Public Sub GetNewQuotation()
         Try
-            Dim strPath As String = Path.Combine(Application.StartupPath, "quotations.txt")
+            Dim strPath As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "quotations.txt")
             If Not File.Exists(strPath) Then Exit Sub
             Dim objLines As New List(Of String)
             For Each strLine As String In File.ReadAllLines(strPath)
@@ -245,8 +245,14 @@ Public Class CActivity
         Try
             If PrinterSettings.InstalledPrinters.Count = 0 Then Exit Sub
             Dim objSettings As PageSettings = New PrinterSettings().DefaultPageSettings
-            DocumentProperties.BoundsWidth = objSettings.Bounds.Width
-            DocumentProperties.BoundsHeight = objSettings.Bounds.Height
+            ' The paper size, not Bounds: Mono's Bounds leave out the margins.
+            If objSettings.Landscape Then
+                DocumentProperties.BoundsWidth = objSettings.PaperSize.Height
+                DocumentProperties.BoundsHeight = objSettings.PaperSize.Width
+            Else
+                DocumentProperties.BoundsWidth = objSettings.PaperSize.Width
+                DocumentProperties.BoundsHeight = objSettings.PaperSize.Height
+            End If
             DocumentProperties.MarginLeft = objSettings.Margins.Left
             DocumentProperties.MarginRight = objSettings.Margins.Right
             DocumentProperties.MarginTop = objSettings.Margins.Top
@@ -269,8 +275,17 @@ Public Class CActivity
         m_intPrintPage = 0
     End Sub
 
+    ''' <summary>
+    ''' Draws the page as the screen does, on an image twice the page's size (about 200 dpi), then
+    ''' prints the image: Mono's printer graphics misplace and clip text drawn on them directly.
+    ''' </summary>
     Private Sub PrintDocument_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
-        PageDraw(Pages(m_intPrintPage), e.Graphics, CInt(e.PageSettings.HardMarginX), CInt(e.PageSettings.HardMarginY), 1, False)
+        Using objImage As New Bitmap(CInt(DocumentProperties.BoundsWidth * 2), CInt(DocumentProperties.BoundsHeight * 2))
+            Using objGraphics As Graphics = Graphics.FromImage(objImage)
+                PageDraw(Pages(m_intPrintPage), objGraphics, 0, 0, 2, True)
+            End Using
+            e.Graphics.DrawImage(objImage, -e.PageSettings.HardMarginX, -e.PageSettings.HardMarginY, DocumentProperties.BoundsWidth, DocumentProperties.BoundsHeight)
+        End Using
         m_intPrintPage += 1
         e.HasMorePages = m_intPrintPage < Pages.Count
     End Sub

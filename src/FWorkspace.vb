@@ -7,7 +7,7 @@ Imports System.Xml
 ''' </summary>
 Public Class CAppSettings
 
-    Private _wordListsFolder As String = Path.Combine(Application.StartupPath, "Word Lists")
+    Private _wordListsFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Word Lists")
     Private _zoom As Single = 0.75
 
     Public Property WordListsFolder() As String
