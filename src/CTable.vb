@@ -2,46 +2,7 @@
 ''' A grid or layout area: its cells, rows, columns and outline rectangles. ActualHeight is the height taken so far.
 ''' </summary>
 Public Class CTable
-
-    Private _left As Single = 0
-    Public Property Left() As Single
-        Get
-            Return _left
-        End Get
-        Set(ByVal Value As Single)
-            _left = Value
-        End Set
-    End Property
-
-    Private _top As Single = 0
-    Public Property Top() As Single
-        Get
-            Return _top
-        End Get
-        Set(ByVal Value As Single)
-            _top = Value
-        End Set
-    End Property
-
-    Private _width As Single = 0
-    Public Property Width() As Single
-        Get
-            Return _width
-        End Get
-        Set(ByVal Value As Single)
-            _width = Value
-        End Set
-    End Property
-
-    Private _height As Single = 0
-    Public Property Height() As Single
-        Get
-            Return _height
-        End Get
-        Set(ByVal Value As Single)
-            _height = Value
-        End Set
-    End Property
+    Inherits CArea
 
     Private _actualHeight As Single = 0
     Public Property ActualHeight() As Single
@@ -102,6 +63,7 @@ End Class
 ''' One square of a table. BaseIndex points a row or column entry at its cell in CTable.Cells.
 ''' </summary>
 Public Class CCell
+    Inherits CArea
 
     Public Sub New()
     End Sub
@@ -170,46 +132,6 @@ Public Class CCell
             _backColor = Value
         End Set
     End Property
-
-    Private _left As Single = 0
-    Public Property Left() As Single
-        Get
-            Return _left
-        End Get
-        Set(ByVal Value As Single)
-            _left = Value
-        End Set
-    End Property
-
-    Private _top As Single = 0
-    Public Property Top() As Single
-        Get
-            Return _top
-        End Get
-        Set(ByVal Value As Single)
-            _top = Value
-        End Set
-    End Property
-
-    Private _width As Single = 0
-    Public Property Width() As Single
-        Get
-            Return _width
-        End Get
-        Set(ByVal Value As Single)
-            _width = Value
-        End Set
-    End Property
-
-    Private _height As Single = 0
-    Public Property Height() As Single
-        Get
-            Return _height
-        End Get
-        Set(ByVal Value As Single)
-            _height = Value
-        End Set
-    End Property
 End Class
 
 Public Class CCellCollection
@@ -220,7 +142,7 @@ End Class
 ''' A piece of text drawn in a cell. AnswerText and AnswerFontColor are used when the answer key is shown.
 ''' </summary>
 Public Class CLabel
-    Inherits CObjectBase
+    Inherits CArea
 
     Private _text As String = String.Empty
     Public Property Text() As String
@@ -331,46 +253,6 @@ Public Class CLabel
             _format = Value
         End Set
     End Property
-
-    Private _left As Single = 0
-    Public Property Left() As Single
-        Get
-            Return _left
-        End Get
-        Set(ByVal Value As Single)
-            _left = Value
-        End Set
-    End Property
-
-    Private _top As Single = 0
-    Public Property Top() As Single
-        Get
-            Return _top
-        End Get
-        Set(ByVal Value As Single)
-            _top = Value
-        End Set
-    End Property
-
-    Private _width As Single = 0
-    Public Property Width() As Single
-        Get
-            Return _width
-        End Get
-        Set(ByVal Value As Single)
-            _width = Value
-        End Set
-    End Property
-
-    Private _height As Single = 0
-    Public Property Height() As Single
-        Get
-            Return _height
-        End Get
-        Set(ByVal Value As Single)
-            _height = Value
-        End Set
-    End Property
 End Class
 
 ''' <summary>Labels of a cell; the keyed Add stores the key on the label.</summary>
@@ -384,6 +266,7 @@ Public Class CLabelCollection
 End Class
 
 Public Class CRow
+    Inherits CArea
 
     Private _cells As CCellCollection = New CCellCollection
     Public Property Cells() As CCellCollection
@@ -392,46 +275,6 @@ Public Class CRow
         End Get
         Set(ByVal Value As CCellCollection)
             _cells = Value
-        End Set
-    End Property
-
-    Private _left As Single = 0
-    Public Property Left() As Single
-        Get
-            Return _left
-        End Get
-        Set(ByVal Value As Single)
-            _left = Value
-        End Set
-    End Property
-
-    Private _top As Single = 0
-    Public Property Top() As Single
-        Get
-            Return _top
-        End Get
-        Set(ByVal Value As Single)
-            _top = Value
-        End Set
-    End Property
-
-    Private _width As Single = 0
-    Public Property Width() As Single
-        Get
-            Return _width
-        End Get
-        Set(ByVal Value As Single)
-            _width = Value
-        End Set
-    End Property
-
-    Private _height As Single = 0
-    Public Property Height() As Single
-        Get
-            Return _height
-        End Get
-        Set(ByVal Value As Single)
-            _height = Value
         End Set
     End Property
 End Class
@@ -441,6 +284,7 @@ Public Class CRowCollection
 End Class
 
 Public Class CColumn
+    Inherits CArea
 
     Private _cells As CCellCollection = New CCellCollection
     Public Property Cells() As CCellCollection
@@ -449,46 +293,6 @@ Public Class CColumn
         End Get
         Set(ByVal Value As CCellCollection)
             _cells = Value
-        End Set
-    End Property
-
-    Private _left As Single = 0
-    Public Property Left() As Single
-        Get
-            Return _left
-        End Get
-        Set(ByVal Value As Single)
-            _left = Value
-        End Set
-    End Property
-
-    Private _top As Single = 0
-    Public Property Top() As Single
-        Get
-            Return _top
-        End Get
-        Set(ByVal Value As Single)
-            _top = Value
-        End Set
-    End Property
-
-    Private _width As Single = 0
-    Public Property Width() As Single
-        Get
-            Return _width
-        End Get
-        Set(ByVal Value As Single)
-            _width = Value
-        End Set
-    End Property
-
-    Private _height As Single = 0
-    Public Property Height() As Single
-        Get
-            Return _height
-        End Get
-        Set(ByVal Value As Single)
-            _height = Value
         End Set
     End Property
 End Class
@@ -501,46 +305,7 @@ End Class
 ''' An outline drawn around a table when Visible.
 ''' </summary>
 Public Class CRectangle
-
-    Private _left As Single = 0
-    Public Property Left() As Single
-        Get
-            Return _left
-        End Get
-        Set(ByVal Value As Single)
-            _left = Value
-        End Set
-    End Property
-
-    Private _top As Single = 0
-    Public Property Top() As Single
-        Get
-            Return _top
-        End Get
-        Set(ByVal Value As Single)
-            _top = Value
-        End Set
-    End Property
-
-    Private _width As Single = 0
-    Public Property Width() As Single
-        Get
-            Return _width
-        End Get
-        Set(ByVal Value As Single)
-            _width = Value
-        End Set
-    End Property
-
-    Private _height As Single = 0
-    Public Property Height() As Single
-        Get
-            Return _height
-        End Get
-        Set(ByVal Value As Single)
-            _height = Value
-        End Set
-    End Property
+    Inherits CArea
 
     Private _lineWidth As Single = 1
     Public Property LineWidth() As Single

@@ -154,25 +154,11 @@ Public Class CWordBankPropertiesA
     End Property
 
     ''' <summary>
-    ''' Writes one Property element per public property, as MUtilities.SaveProperties does, with
-    ''' the WBBorder options nested one level deeper.
+    ''' Writes one Property element per public property through MUtilities.SaveProperties, which nests
+    ''' the WBBorder options one level deeper.
     ''' </summary>
     Public Sub SavePropertiesEx(ByVal objWriter As System.Xml.XmlTextWriter)
-        Try
-            For Each objProperty As System.Reflection.PropertyInfo In Me.GetType.GetProperties
-                objWriter.WriteStartElement("Property")
-                objWriter.WriteElementString("Name", objProperty.Name)
-                objWriter.WriteElementString("Type", objProperty.PropertyType.Name)
-                If objProperty.Name = "WBBorder" Then
-                    MUtilities.SaveProperties(objWriter, Me.WBBorder)
-                Else
-                    objWriter.WriteElementString("Value", objProperty.GetValue(Me, Nothing).ToString)
-                End If
-                objWriter.WriteEndElement()
-            Next
-        Catch ex As Exception
-            MExceptionHandler.HandleException(m_strModuleName, ex)
-        End Try
+        MUtilities.SaveProperties(objWriter, Me)
     End Sub
 
 End Class

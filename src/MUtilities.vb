@@ -297,7 +297,9 @@ Module MUtilities
             Using objBitmap As Bitmap = New Bitmap(1, 1)
                 objBitmap.SetResolution(96, 96)
                 Using objGraphics As Graphics = Graphics.FromImage(objBitmap)
-                    Return objGraphics.MeasureString(strText, objFont, PointF.Empty, StringFormat.GenericTypographic).Width + 2
+                    Dim objFormat As StringFormat = CType(StringFormat.GenericTypographic.Clone, StringFormat)
+                    objFormat.FormatFlags = objFormat.FormatFlags Or StringFormatFlags.MeasureTrailingSpaces
+                    Return objGraphics.MeasureString(strText, objFont, PointF.Empty, objFormat).Width + 2
                 End Using
             End Using
         Catch ex As Exception
@@ -314,7 +316,8 @@ Module MUtilities
             If objLabel Is Nothing OrElse objLabel.Font Is Nothing Then Return 0
             Dim strText As String = objLabel.Text
             If String.IsNullOrEmpty(strText) Then strText = " "
-            Dim intWidth As Integer = Math.Max(1, CInt(objLabel.Width))
+            ' A little narrower than the label, since text drawn at another zoom may wrap sooner.
+            Dim intWidth As Integer = Math.Max(1, CInt(objLabel.Width * 0.95))
             Using objBitmap As Bitmap = New Bitmap(1, 1)
                 objBitmap.SetResolution(96, 96)
                 Using objGraphics As Graphics = Graphics.FromImage(objBitmap)
@@ -345,6 +348,9 @@ Module MUtilities
                 objWriter.WriteElementString("Type", objProperty.PropertyType.Name)
                 If objValue Is Nothing Then
                     objWriter.WriteElementString("Value", String.Empty)
+                ElseIf TypeOf objValue Is CPropertiesBase Then
+                    ' Nested options (Headings, WBBorder) go one level deeper.
+                    SaveProperties(objWriter, objValue)
                 Else
                     objWriter.WriteElementString("Value", objValue.ToString)
                 End If

@@ -1,5 +1,6 @@
 ''' <summary>The keyed add, lookup and remove rules stated in ChangeAll.vb and Structures.vb.</summary>
 Public Class CollectionTests
+    Inherits ProgramTest
 
     <Fact>
     Public Sub ChangeAllKeysActOnTheFirstMatchAndBadIndexesRemoveNothing()
@@ -18,10 +19,8 @@ Public Class CollectionTests
         objList.Remove("x")
         Assert.Equal(2, objList.Count)
         Assert.Same(objC, objList("x"))
-        Using objAnswer As New ModalAnswer
-            objList.Remove(2)
-            Assert.Equal({"Index not valid!"}, objAnswer.Messages)
-        End Using
+        objList.Remove(2)
+        Assert.Equal({"Index not valid!"}, Dialogs.Messages)
         Assert.Equal(2, objList.Count)
     End Sub
 
@@ -38,11 +37,9 @@ Public Class CollectionTests
         Assert.Equal(2, objList.Count)
         Assert.Same(arrItems(2), objList(1))
         ' "c" still carries Index 2, which is now past the end: the removal is refused.
-        Using objAnswer As New ModalAnswer
-            objList.Remove("c")
-            objList.Remove(-1)
-            Assert.Equal({"Index not valid!", "Index not valid!"}, objAnswer.Messages)
-        End Using
+        objList.Remove("c")
+        objList.Remove(-1)
+        Assert.Equal({"Index not valid!", "Index not valid!"}, Dialogs.Messages)
         Assert.Equal(2, objList.Count)
     End Sub
 End Class

@@ -1,11 +1,6 @@
 ''' <summary>Issue 2: new crossword, making it from a word list, options, answer key, pages, close.</summary>
 Public Class CrosswordTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If MGlobalVariables.Global.ShowAnswers Then Workspace.ToggleShowAnswers()
-        Workspace.CloseActivity()
-    End Sub
+    Inherits ProgramTest
 
     <Fact>
     Public Sub NewShowsWordListsOptionsAndAnEmptyPage()
@@ -40,17 +35,15 @@ Public Class CrosswordTests
     <Fact>
     Public Sub AWordWithoutACrossingIsNamedAndOnlyPlacedWhenUnconnectedAreAllowed()
         Dim strFolder = WriteWordList("planet", "plant", "lantern", "net", "quiz")
-        Using objAnswer As New ModalAnswer
-            Dim objActivity = NewCrossword("List.xml", strFolder)
-            ' "quiz" shares no letter with the others: either it or they stay out.
-            Dim arrUnplaced = objActivity.WordList.Cast(Of CWordItem).Where(Function(w) Not w.Placed).Select(Function(w) w.Word).ToArray
-            Assert.NotEmpty(arrUnplaced)
-            Assert.Contains(objAnswer.Messages, Function(m) m.Contains("could not be placed") AndAlso arrUnplaced.All(Function(w) m.Contains(w)))
-            Assert.Equal(objActivity.WordList.Count - arrUnplaced.Length + 2, objActivity.MyClues.CluesAll.Count)
-            objActivity.General.AllowUnconnected = "Yes"
-            Assert.All(objActivity.WordList.Cast(Of CWordItem), Sub(w) Assert.True(w.Placed))
-            Assert.Contains(objActivity.MyCrosswords.Cast(Of CCrossword), Function(w) w.Word = "quiz")
-        End Using
+        Dim objActivity = NewCrossword("List.xml", strFolder)
+        ' "quiz" shares no letter with the others: either it or they stay out.
+        Dim arrUnplaced = objActivity.WordList.Cast(Of CWordItem).Where(Function(w) Not w.Placed).Select(Function(w) w.Word).ToArray
+        Assert.NotEmpty(arrUnplaced)
+        Assert.Contains(Dialogs.Messages, Function(m) m.Contains("could not be placed") AndAlso arrUnplaced.All(Function(w) m.Contains(w)))
+        Assert.Equal(objActivity.WordList.Count - arrUnplaced.Length + 2, objActivity.MyClues.CluesAll.Count)
+        objActivity.General.AllowUnconnected = "Yes"
+        Assert.All(objActivity.WordList.Cast(Of CWordItem), Sub(w) Assert.True(w.Placed))
+        Assert.Contains(objActivity.MyCrosswords.Cast(Of CCrossword), Function(w) w.Word = "quiz")
     End Sub
 
     <Fact>
@@ -92,12 +85,9 @@ Public Class CrosswordTests
         Dim objActivity = NewCrossword()
         Dim objCase = ComponentModel.TypeDescriptor.GetProperties(objActivity.General)("ActivityTextCase")
         Assert.Equal({"UPPERCASE", "lowercase", "Original"}, objCase.Converter.GetStandardValues().Cast(Of String))
-        Using New ModalAnswer(Sub(f) ModalAnswer.Click(f, "OK"))
-            Dim objColor = CStr(New EditorColor().EditValue(Nothing, Nothing, "Blue"))
-            objActivity.General.AnswerColor = objColor
-            Dim objFont = CStr(New EditorFont().EditValue(Nothing, Nothing, "Courier New, 14pt, style=Bold"))
-            objActivity.General.ActivityFont = objFont
-        End Using
+        Dialogs.Answer = Sub(f) ModalAnswer.Click(f, "OK")
+        objActivity.General.AnswerColor = CStr(New EditorColor().EditValue(Nothing, Nothing, "Blue"))
+        objActivity.General.ActivityFont = CStr(New EditorFont().EditValue(Nothing, Nothing, "Courier New, 14pt, style=Bold"))
         Assert.Equal(Color.Blue.ToArgb, objActivity.General.MyAnswerColor.ToArgb)
         Assert.Equal(14, objActivity.General.MyActivityFont.Size)
         Assert.True(objActivity.General.MyActivityFont.Bold)

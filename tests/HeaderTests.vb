@@ -1,10 +1,6 @@
 ''' <summary>Issue 6: title and instructions in the first page's header, quotation in the footer.</summary>
 Public Class HeaderTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Workspace.CloseActivity()
-    End Sub
+    Inherits ProgramTest
 
     <Fact>
     Public Sub TheTitleFromTheGridIsDrawnAboveTheWorkArea()
@@ -29,14 +25,13 @@ Public Class HeaderTests
         Dim objInstructions = ComponentModel.TypeDescriptor.GetProperties(objActivity.Headers)("Instructions")
         Dim objEditor = CType(objInstructions.GetEditor(GetType(Drawing.Design.UITypeEditor)), Drawing.Design.UITypeEditor)
         Dim strShown As String = Nothing
-        Using New ModalAnswer(Sub(f)
-                                  Dim frm = CType(f, FTextEditor)
-                                  strShown = frm.TextBox.Text
-                                  frm.TextBox.Text = "Fill in every animal."
-                                  ModalAnswer.Click(frm, strButton)
-                              End Sub)
-            objInstructions.SetValue(objActivity.Headers, objEditor.EditValue(Nothing, Nothing, strOld))
-        End Using
+        Dialogs.Answer = Sub(f)
+                             Dim frm = CType(f, FTextEditor)
+                             strShown = frm.TextBox.Text
+                             frm.TextBox.Text = "Fill in every animal."
+                             ModalAnswer.Click(frm, strButton)
+                         End Sub
+        objInstructions.SetValue(objActivity.Headers, objEditor.EditValue(Nothing, Nothing, strOld))
         Assert.Equal(strOld, strShown)
         Dim strExpected = If(strButton = "OK", "Fill in every animal.", strOld)
         Assert.Equal(strExpected, objActivity.Headers.FirstPageHeader.Instructions)

@@ -2,12 +2,7 @@ Imports System.Drawing.Printing
 
 ''' <summary>Issue 4: print preview and printing every page (a PDF printer stands in for the device).</summary>
 Public Class PrintTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If MGlobalVariables.Global.ShowAnswers Then Workspace.ToggleShowAnswers()
-        Workspace.CloseActivity()
-    End Sub
+    Inherits ProgramTest
 
     ''' <summary>Runs the document through a preview controller and returns its page images.</summary>
     Private Function PreviewPages(ByVal objDocument As PrintDocument) As PreviewPageInfo()
@@ -23,13 +18,13 @@ Public Class PrintTests
         objActivity.Clues.CluesFont = "Arial, 40pt"
         Workspace.ToggleShowAnswers()
         Dim arrPages As PreviewPageInfo() = Nothing
-        Using objAnswer As New ModalAnswer(Sub(f)
-                                               arrPages = PreviewPages(CType(f, PrintPreviewDialog).Document)
-                                               f.Close()
-                                           End Sub)
-            Workspace.mnuPrintPreview.PerformClick()
-            Assert.Empty(objAnswer.Messages)
-        End Using
+        Dialogs.Answer = Sub(f)
+                             arrPages = PreviewPages(CType(f, PrintPreviewDialog).Document)
+                             f.Close()
+                         End Sub
+        Dialogs.Messages.Clear()
+        Workspace.mnuPrintPreview.PerformClick()
+        Assert.Empty(Dialogs.Messages)
         Assert.Equal(objActivity.Pages.Count, arrPages.Length)
         Assert.True(arrPages.Length > 1)
         Assert.True(CountPixels(New Bitmap(arrPages(0).Image), Color.Red) > 50)

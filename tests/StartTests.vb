@@ -1,13 +1,14 @@
 ''' <summary>Issues 2 and 7: the evaluation dialog at start and the buy-now reminder on close.</summary>
 Public Class StartTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Private ReadOnly m_strEvaluationFile As String = Path.Combine(MStart.Workspace.ApplicationDataFolder, "evaluation.dat")
     Private ReadOnly m_arrSaved As Byte() = If(File.Exists(m_strEvaluationFile), File.ReadAllBytes(m_strEvaluationFile), Nothing)
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         If m_arrSaved Is Nothing Then File.Delete(m_strEvaluationFile) Else File.WriteAllBytes(m_strEvaluationFile, m_arrSaved)
         MGlobalVariables.Global.Eval = False
+        MyBase.Dispose()
     End Sub
 
     Private Function ShowEvaluation() As FEvaluation
@@ -55,21 +56,24 @@ Public Class StartTests
         MGlobalVariables.Global.Eval = True
         MGlobalVariables.Global.TrialDaysLeft = intDaysLeft
         Dim strShown As String = Nothing
+        Dim objButtonSize As Size
+        Dim blnBackground As Boolean
         Dim objWorkspace As New FWorkspace
         objWorkspace.Show()
-        Using objAnswer As New ModalAnswer(Sub(f)
-                                               Dim frm = CType(f, FBuyNow)
-                                               strShown = frm.lblTrialDaysLeft.Text
-                                               Assert.Equal(New Size(112, 31), frm.picBuyNow.Image.Size)
-                                               Assert.NotNull(frm.pnlBase.BackgroundImage)
-                                               Dim objButton = If(strButton = "Buy Now", frm.picBuyNow, frm.picBuyLater)
-                                               GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objButton, {EventArgs.Empty})
-                                           End Sub)
-            objWorkspace.mnuExit.PerformClick()
-            Assert.Equal(strLine, strShown)
-            Assert.True(objWorkspace.IsDisposed)
-            If strButton = "Buy Now" Then Assert.Equal({"Purchasing is not available in this version."}, objAnswer.Messages)
-        End Using
+        Dialogs.Answer = Sub(f)
+                             Dim frm = CType(f, FBuyNow)
+                             strShown = frm.lblTrialDaysLeft.Text
+                             objButtonSize = frm.picBuyNow.Image.Size
+                             blnBackground = frm.pnlBase.BackgroundImage IsNot Nothing
+                             Dim objButton = If(strButton = "Buy Now", frm.picBuyNow, frm.picBuyLater)
+                             GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objButton, {EventArgs.Empty})
+                         End Sub
+        objWorkspace.mnuExit.PerformClick()
+        Assert.Equal(strLine, strShown)
+        Assert.Equal(New Size(112, 31), objButtonSize)
+        Assert.True(blnBackground)
+        Assert.True(objWorkspace.IsDisposed)
+        If strButton = "Buy Now" Then Assert.Equal({"Purchasing is not available in this version."}, Dialogs.Messages)
         Assert.True(MGlobalVariables.Global.Eval)
     End Sub
 End Class

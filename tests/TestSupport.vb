@@ -1,37 +1,32 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Answers the modal windows a job opens while it runs: message box texts are kept and the box
-''' closed; any other modal form is handed to the test's answer (or closed).
+''' Answers the modal windows a job opens while a test runs: message box texts are kept and the
+''' box closed; any other modal form is handed to Answer when the test set one.
 ''' </summary>
 Public Class ModalAnswer
     Implements IDisposable
 
     Private WithEvents m_objTimer As New Timer With {.Interval = 100}
     Private m_objSeen As New List(Of Form)
-    Private m_objAnswer As Action(Of Form)
+    Public Answer As Action(Of Form)
     Public Messages As New List(Of String)
-    Public Forms As New List(Of Form)
 
-    Public Sub New(Optional ByVal objAnswer As Action(Of Form) = Nothing)
-        m_objAnswer = objAnswer
+    Public Sub New()
         m_objTimer.Start()
     End Sub
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_objTimer.Tick
         For Each objForm As Form In Application.OpenForms.Cast(Of Form).ToList
             If objForm.Modal AndAlso Not m_objSeen.Contains(objForm) Then
-                m_objSeen.Add(objForm)
                 Dim objText = objForm.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 If objText IsNot Nothing Then
+                    m_objSeen.Add(objForm)
                     Messages.Add(CStr(objText.GetValue(objForm)))
                     objForm.Close()
-                ElseIf m_objAnswer IsNot Nothing Then
-                    Forms.Add(objForm)
-                    m_objAnswer(objForm)
-                Else
-                    Forms.Add(objForm)
-                    objForm.Close()
+                ElseIf Answer IsNot Nothing Then
+                    m_objSeen.Add(objForm)
+                    Answer(objForm)
                 End If
             End If
         Next
@@ -50,6 +45,19 @@ Public Class ModalAnswer
             End If
             Click(objControl, strText)
         Next
+    End Sub
+End Class
+
+''' <summary>Base of the tests: answers dialogs, and closes what the test opened.</summary>
+Public MustInherit Class ProgramTest
+    Implements IDisposable
+
+    Protected ReadOnly Dialogs As New ModalAnswer
+
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        Dialogs.Dispose()
+        If MGlobalVariables.Global.ShowAnswers Then Workspace.ToggleShowAnswers()
+        Workspace.CloseActivity()
     End Sub
 End Class
 

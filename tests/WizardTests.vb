@@ -1,22 +1,17 @@
 ''' <summary>Issue 5: a new crossword from the wizard.</summary>
 Public Class WizardTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Workspace.CloseActivity()
-    End Sub
+    Inherits ProgramTest
 
     <Fact>
     Public Sub TheWizardsTitleWordBankAndListMakeThePuzzle()
-        Using New ModalAnswer(Sub(f)
-                                  Dim frm = CType(f, FWizard)
-                                  frm.txtTitle.Text = "Zoo Words"
-                                  frm.chkWordBank.Checked = False
-                                  frm.lstWordLists.SelectedItem = "Animals.xml"
-                                  frm.btnOK.PerformClick()
-                              End Sub)
-            Workspace.mnuNewWizard.PerformClick()
-        End Using
+        Dialogs.Answer = Sub(f)
+                             Dim frm = CType(f, FWizard)
+                             frm.txtTitle.Text = "Zoo Words"
+                             frm.chkWordBank.Checked = False
+                             frm.lstWordLists.SelectedItem = "Animals.xml"
+                             frm.btnOK.PerformClick()
+                         End Sub
+        Workspace.mnuNewWizard.PerformClick()
         Dim objActivity = CType(Workspace.Activity, CCrosswordActivity)
         Assert.Equal("Zoo Words", objActivity.Pages(0).Header.Cells(0).Labels(0).Text)
         Assert.Equal("No", objActivity.WordBank.WordBankVisible)
@@ -27,9 +22,8 @@ Public Class WizardTests
 
     <Fact>
     Public Sub CancelCreatesNothing()
-        Using New ModalAnswer(Sub(f) CType(f, FWizard).btnCancel.PerformClick())
-            Workspace.mnuNewWizard.PerformClick()
-        End Using
+        Dialogs.Answer = Sub(f) CType(f, FWizard).btnCancel.PerformClick()
+        Workspace.mnuNewWizard.PerformClick()
         Assert.Null(Workspace.Activity)
     End Sub
 End Class
