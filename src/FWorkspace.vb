@@ -237,6 +237,8 @@ Public Class FWorkspace : Inherits Form
     Public Sub PrintPreview()
         Try
             If Activity Is Nothing Then Return
+            ' Mono's preview shows an empty dialog rather than failing when there is no printer.
+            If PrinterSettings.InstalledPrinters.Count = 0 Then Throw New InvalidPrinterException(New PrinterSettings)
             Using dlg As New PrintPreviewDialog
                 dlg.Document = Activity.GetPrintDocument()
                 dlg.UseAntiAlias = True
