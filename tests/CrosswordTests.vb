@@ -112,9 +112,10 @@ Public Class CrosswordTests
         Assert.True(objActivity.MyClues.Tables(1).Cells.Count > 0)
         Workspace.mnuNextPage.PerformClick()
         Assert.Equal(1, objActivity.CurrentPage)
-        Assert.False(Workspace.mnuNextPage.Enabled AndAlso objActivity.Pages.Count = 2)
+        Assert.Equal(objActivity.Pages.Count > 2, Workspace.mnuNextPage.Enabled)
         Workspace.mnuPreviousPage.PerformClick()
         Assert.Equal(0, objActivity.CurrentPage)
+        Assert.False(Workspace.mnuPreviousPage.Enabled)
     End Sub
 
     <Fact>
