@@ -26,15 +26,7 @@ Public Class FWizard : Inherits System.Windows.Forms.Form
         Try
             _strFolder = MStart.Workspace.AppSettings.WordListsFolder
             lstWordLists.Items.Clear()
-            If Not String.IsNullOrEmpty(_strFolder) AndAlso Directory.Exists(_strFolder) Then
-                Dim arrFiles() As String = Directory.GetFiles(_strFolder, "*.xml")
-                Dim arrNames(arrFiles.Length - 1) As String
-                For i As Integer = 0 To arrFiles.Length - 1
-                    arrNames(i) = Path.GetFileName(arrFiles(i))
-                Next
-                Array.Sort(arrNames, StringComparer.OrdinalIgnoreCase)
-                lstWordLists.Items.AddRange(arrNames)
-            End If
+            lstWordLists.Items.AddRange(UActivityUI.GetWordListNames(_strFolder))
             If lstWordLists.Items.Count > 0 Then lstWordLists.SelectedIndex = 0
         Catch ex As Exception
             MExceptionHandler.HandleException(m_strModuleName, ex)

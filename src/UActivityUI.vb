@@ -27,19 +27,24 @@ Public Class UActivityUI : Inherits UserControl
         Try
             _strFolder = strFolder
             lstFiles.Items.Clear()
-            If Directory.Exists(strFolder) Then
-                Dim arrFiles() As String = Directory.GetFiles(strFolder, "*.xml")
-                Dim arrNames(arrFiles.Length - 1) As String
-                For i As Integer = 0 To arrFiles.Length - 1
-                    arrNames(i) = Path.GetFileName(arrFiles(i))
-                Next
-                Array.Sort(arrNames, StringComparer.OrdinalIgnoreCase)
-                lstFiles.Items.AddRange(arrNames)
-            End If
+            lstFiles.Items.AddRange(GetWordListNames(strFolder))
         Catch ex As Exception
             MExceptionHandler.HandleException(m_strModuleName, ex)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The names of the folder's *.xml word list files, sorted; none when the folder is missing.
+    ''' </summary>
+    Public Shared Function GetWordListNames(ByVal strFolder As String) As String()
+        If String.IsNullOrEmpty(strFolder) OrElse Not Directory.Exists(strFolder) Then Return New String() {}
+        Dim arrNames() As String = Directory.GetFiles(strFolder, "*.xml")
+        For i As Integer = 0 To arrNames.Length - 1
+            arrNames(i) = Path.GetFileName(arrNames(i))
+        Next
+        Array.Sort(arrNames, StringComparer.OrdinalIgnoreCase)
+        Return arrNames
+    End Function
 
     ''' <summary>
     ''' Lists the files of the folder last given to ShowFiles again, keeping the selected entry
