@@ -184,7 +184,7 @@ Public Class CActivity
             If blnScreen Then objGraphics.Clear(Color.White)
 
             For Each objLabel As CLabel In objPage.Header.Cells(0).Labels
-                DrawLabel(objLabel, objGraphics, intLeftOffSet, intTopOffSet, sngZoom)
+                objLabel.Draw(objGraphics, intLeftOffSet, intTopOffSet, sngZoom)
             Next
 
             Dim objFooter As New CLabel
@@ -196,20 +196,12 @@ Public Class CActivity
             objFooter.Width = objPage.Width
             objFooter.Top = DocumentProperties.BoundsHeight - DocumentProperties.MarginBottom - FooterHeight + 8
             objFooter.Height = FooterHeight - 8
-            DrawLabel(objFooter, objGraphics, intLeftOffSet, intTopOffSet, sngZoom)
+            objFooter.Draw(objGraphics, intLeftOffSet, intTopOffSet, sngZoom)
 
             Me.Draw(intPageNumber, objGraphics, intLeftOffSet, intTopOffSet, sngZoom, New StringFormat)
         Catch ex As Exception
             HandleException(m_strModuleName, ex)
         End Try
-    End Sub
-
-    Private Sub DrawLabel(ByVal objLabel As CLabel, ByVal objGraphics As Graphics, ByVal intLeftOffSet As Integer, ByVal intTopOffSet As Integer, ByVal sngZoom As Single)
-        If objLabel.Text = String.Empty Then Exit Sub
-        Dim objRect As New RectangleF(objLabel.Left * sngZoom - intLeftOffSet, objLabel.Top * sngZoom - intTopOffSet, objLabel.Width * sngZoom, objLabel.Height * sngZoom)
-        Using objFont As New Font(objLabel.Font.Name, objLabel.Font.Size * sngZoom, objLabel.Font.Style), objBrush As New SolidBrush(objLabel.FontColor)
-            objGraphics.DrawString(objLabel.Text, objFont, objBrush, objRect, objLabel.Format)
-        End Using
     End Sub
 
     ''' <summary>Shows the options of this activity in the grid, in their PropertyOrder.</summary>

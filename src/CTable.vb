@@ -253,6 +253,15 @@ Public Class CLabel
             _format = Value
         End Set
     End Property
+    ''' <summary>Draws the text in its rectangle, scaled by sngZoom and moved by the offsets.</summary>
+    Public Sub Draw(ByVal objGraphics As Graphics, ByVal intLeftOffSet As Integer, ByVal intTopOffSet As Integer, ByVal sngZoom As Single)
+        If _text = String.Empty Then Exit Sub
+        Dim objRect As New RectangleF(Left * sngZoom - intLeftOffSet, Top * sngZoom - intTopOffSet, Width * sngZoom, Height * sngZoom)
+        Using objFont As New Font(_font.Name, _font.Size * sngZoom, _font.Style), objBrush As New SolidBrush(_fontColor)
+            objGraphics.DrawString(_text, objFont, objBrush, objRect, _format)
+        End Using
+    End Sub
+
 End Class
 
 ''' <summary>Labels of a cell; the keyed Add stores the key on the label.</summary>

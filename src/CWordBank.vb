@@ -87,9 +87,7 @@ Public Class CWordBank
         Try
             If Not Me.Visible Or intPageNumber <> m_intPageNumber Or m_objTable.Cells.Count = 0 Then Exit Sub
             For Each objLabel As CLabel In m_objTable.Cells(0).Labels
-                Using objFont As New Font(objLabel.Font.Name, objLabel.Font.Size * sngZoom, objLabel.Font.Style), objBrush As New SolidBrush(objLabel.FontColor)
-                    objGraphics.DrawString(objLabel.Text, objFont, objBrush, New RectangleF(objLabel.Left * sngZoom - intLeftOffSet, objLabel.Top * sngZoom - intTopOffSet, objLabel.Width * sngZoom, objLabel.Height * sngZoom), objLabel.Format)
-                End Using
+                objLabel.Draw(objGraphics, intLeftOffSet, intTopOffSet, sngZoom)
             Next
             For Each objRectangle As CRectangle In m_objTable.Rectangles
                 If objRectangle.Visible And objRectangle.LineWidth > 0 Then
