@@ -388,17 +388,13 @@ Module MUtilities
                 Return 0
             End If
 
-            Dim strText As String = File.ReadAllText(strPath).Trim
             Dim lngTicks As Long
-            Dim dteFirstRun As DateTime
-            If Long.TryParse(strText, NumberStyles.Integer, CultureInfo.InvariantCulture, lngTicks) _
-                AndAlso lngTicks >= DateTime.MinValue.Ticks AndAlso lngTicks <= DateTime.MaxValue.Ticks Then
-                dteFirstRun = New DateTime(lngTicks)
-            ElseIf Not DateTime.TryParseExact(strText, "o", CultureInfo.InvariantCulture, DateTimeStyles.RoundtripKind, dteFirstRun) Then
+            If Not Long.TryParse(File.ReadAllText(strPath).Trim, NumberStyles.Integer, CultureInfo.InvariantCulture, lngTicks) _
+                OrElse lngTicks < DateTime.MinValue.Ticks OrElse lngTicks > DateTime.MaxValue.Ticks Then
                 Return EVALUATION_EXPIRED_DAYS
             End If
 
-            Return Math.Max(0, (DateTime.Today - dteFirstRun.Date).Days)
+            Return Math.Max(0, (DateTime.Today - New DateTime(lngTicks).Date).Days)
         Catch ex As Exception
             MExceptionHandler.HandleException(m_strModuleName, ex)
             Return EVALUATION_EXPIRED_DAYS
