@@ -962,7 +962,7 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
             ' Set each Row's Left, Top, Height and Width
             For Each objRow In CrosswordTable.Rows
 
-                objRow.Left = sngLeft
+                objRow.Left = CrosswordTable.Left
                 objRow.Width = sngWidth
                 objRow.Height = sngRowHeight
                 objRow.Top = sngTop
@@ -1438,7 +1438,7 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
 
                     If l <> 0 Then
                         If UnplacedWords.Count = 0 Then
-                            Me.IncrementProgressBar(50 - (k * intStepSize))
+                            Me.IncrementProgressBar(50 - ((k + 1) * intStepSize))
                             GoTo StartOver
                         End If
                     End If
@@ -1458,7 +1458,7 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
                         objNewCrossword = New CCrossword
                         objNewCrossword.Word = WorkingWordList.Item(arraySort(a)).Word
                         strWordHoriz = WorkingWordList.Item(arraySort(a)).Word
-                        Do While strWordHoriz.IndexOfAny(arrIgnore) > 0
+                        Do While strWordHoriz.IndexOfAny(arrIgnore) >= 0
                             strWordHoriz = strWordHoriz.Remove(strWordHoriz.IndexOfAny(arrIgnore), 1)
                         Loop
                         objNewCrossword.ModifiedWord = strWordHoriz
@@ -3050,10 +3050,9 @@ StartOver:
             objXMLTextWriter.WriteEndElement()
 
         Catch Ex As Exception
-            If Ex.Message.Trim = "There is not enough space on the disk." Then
-                Throw
-            End If
-            MExceptionHandler.HandleException(m_strModuleName, Ex)
+            ' Every write error goes back to SaveActivity, which reports it and leaves the
+            ' activity unsaved instead of finishing an incomplete file.
+            Throw
 
         End Try
 
@@ -3104,6 +3103,7 @@ StartOver:
                     objRectF = New RectangleF(sngX1, sngY1, sngWidth, sngHeight)
                     objSolidBrush = New SolidBrush(objCell.BackColor)
                     objGraphics.FillRectangle(objSolidBrush, objRectF)
+                    objSolidBrush.Dispose()
 
                 Next
 
@@ -3130,6 +3130,7 @@ StartOver:
                             objGraphics.DrawLine(objPen, _
                                 sngX1, sngY1, _
                                 sngX2, sngY2)
+                            objPen.Dispose()
                         End If
 
                         ' Draw Cell Left Border
@@ -3142,6 +3143,7 @@ StartOver:
                             objGraphics.DrawLine(objPen, _
                                 sngX1, sngY1, _
                                 sngX2, sngY2)
+                            objPen.Dispose()
                         End If
 
                         ' Draw Cell Right Border
@@ -3154,6 +3156,7 @@ StartOver:
                             objGraphics.DrawLine(objPen, _
                                 sngX1, sngY1, _
                                 sngX2, sngY2)
+                            objPen.Dispose()
                         End If
 
                         ' Draw Cell Bottom Border
@@ -3166,6 +3169,7 @@ StartOver:
                             objGraphics.DrawLine(objPen, _
                                 sngX1, sngY1, _
                                 sngX2, sngY2)
+                            objPen.Dispose()
                         End If
 
                     End If
@@ -3274,6 +3278,8 @@ StartOver:
                                 End If
                             End If
                         End If
+                        objFont.Dispose()
+                        objSolidBrush.Dispose()
 
                     Next
 
@@ -3291,6 +3297,7 @@ StartOver:
                         If objRectangle.LineWidth <> 0.0F Then
                             objPen = New Pen(objRectangle.Color, sngLineWidth)
                             objGraphics.DrawRectangle(objPen, sngX1, sngY1, sngWidth, sngHeight)
+                            objPen.Dispose()
                         End If
 
                     End If

@@ -415,7 +415,7 @@ Public Class CCrosswordClues
 
     ''' <summary>
     ''' The taller column is laid out first and adds pages as it overflows. The shorter column then
-    ''' fills the tables already made and never adds pages.
+    ''' fills the tables already made, and adds a page only where it breaks differently.
     ''' </summary>
     Private Sub ProcessClues(ByVal objParent As CCrosswordActivity)
         Try
@@ -564,9 +564,19 @@ Public Class CCrosswordClues
                 'Check to see if clue fits in this table
 				'Add new page if necessary
 				If sngHeight < objCell.Height Then
-					' This pass only moves to the next existing table. It relies on the first pass
-					' having made enough tables.
+					' This column can break at other clues than the first one, so it adds a page
+					' when it runs past the tables the first pass made.
 					intIndex2 += 1
+					If intIndex2 = Me.Tables.Count Then
+						objParent.AddNewPage()
+						objWorkAreaTemp = objParent.Pages(intIndex2).WorkArea
+						objTable = New CTable
+						objTable.Width = objWorkAreaTemp.Width
+						objTable.Left = objWorkAreaTemp.Left
+						objTable.Top = objWorkAreaTemp.Top
+						objTable.Height = objWorkAreaTemp.Height
+						Me.Tables.Add(objTable)
+					End If
 					objTableTemp = Me.Tables(intIndex2)
 					sngTop = objTableTemp.Top
 					sngHeight = objTableTemp.Height
@@ -646,6 +656,8 @@ Public Class CCrosswordClues
                             objGraphics.DrawString(objLabel.Text, objFont, _
                             objBrush, sngRectangleX, sngRectangleY, objStringFormat)
                         End If
+                        objFont.Dispose()
+                        objBrush.Dispose()
 
                     Next
                 Next

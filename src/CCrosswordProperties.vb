@@ -55,7 +55,9 @@ Public Class CCrosswordProperties
 				Value = Value.Substring(0, 3)
 			End If
 			If IsNumeric(Value) Then
-				Dim intValue As Integer = Integer.Parse(Value)
+				' A number with decimals is rounded to a whole one, which GetMaximumWords parses.
+				Dim intValue As Integer = CInt(Value)
+				Value = intValue.ToString
 				If intValue > 100 Then Value = "100"
 				If intValue < 5 Then Value = "5"
 			Else

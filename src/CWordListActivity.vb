@@ -208,7 +208,8 @@ Public Class CWordListActivity
         Dim intWordCounter As Integer
         Dim intMaxWords As Integer
         Dim arrRandomNumbers() As Integer
-        Dim arrIntegerList() As Integer
+        ' Empty until words are copied in, so no ticked words give an empty working list.
+        Dim arrIntegerList() As Integer = New Integer() {}
         Dim intRandomList As Integer
         Dim objRandomNumbers As CRandomGenerator
         Dim selwords As CWordList
@@ -371,6 +372,9 @@ Public Class CWordListActivity
             ' drawing done on a 24-bit one after it is assigned). PageGraphics is bound
             ' to it here, and ReDrawPage draws through PageGraphics, so DrawPage must run at
             ' least once before ReDrawPage.
+            ' The previous page image and its graphics are released before they are replaced.
+            If Not PageGraphics Is Nothing Then PageGraphics.Dispose()
+            If Not Display.picPage.Image Is Nothing Then Display.picPage.Image.Dispose()
             Display.picPage.Image = New Bitmap(Display.picPage.Width, Display.picPage.Height, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
             PageGraphics = Graphics.FromImage(Display.picPage.Image)
 

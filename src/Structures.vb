@@ -171,8 +171,9 @@ Public Class CCharacterCollection
                 Dim intIndex As Integer
                 For Each Character As CCharacter In Me
                     If Character.Key = strKey Then
-                        ' Removal uses the Index stored at add time, not the loop position.
-                        intIndex = Character.Index
+                        ' Removal uses the item's current position, since Index is not renumbered
+                        ' when an earlier item is removed.
+                        intIndex = List.IndexOf(Character)
                         If ((intIndex > Count - 1) Or (intIndex < 0)) Then
                             MessageBox.Show("Index not valid!")
                         Else
@@ -225,9 +226,7 @@ Public Class CCharacterCollection
                 If Not strKey = Nothing Then
                     For Each Character As CCharacter In Me
                         If Character.Key = strKey Then
-                            ' This returns the item at the stored Index, which is the matched
-                            ' character only while Index still equals its position.
-                            Return CType(List.Item(Character.Index), CCharacter)
+                            Return Character
                         End If
                     Next
                 End If

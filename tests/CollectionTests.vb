@@ -25,21 +25,20 @@ Public Class CollectionTests
     End Sub
 
     <Fact>
-    Public Sub CharacterKeysUseTheIndexStoredWhenAdded()
+    Public Sub CharacterKeysFindTheirItemAfterAnEarlierOneIsRemoved()
         Dim objList As New CCharacterCollection
-        Dim arrItems = Enumerable.Range(0, 3).Select(Function(i) New CCharacter With {.Character = "abc"(i)}).ToArray
-        objList.Add(arrItems(0), "a")
-        objList.Add(arrItems(1), "b")
-        objList.Add(arrItems(2), "c")
-        Assert.Same(arrItems(1), objList("b"))
+        Dim arrItems = Enumerable.Range(0, 4).Select(Function(i) New CCharacter With {.Character = "abcd"(i)}).ToArray
+        For i = 0 To 3
+            objList.Add(arrItems(i), "abcd"(i))
+        Next
         Assert.Null(objList(CStr(Nothing)))
-        objList.Remove("b")
-        Assert.Equal(2, objList.Count)
-        Assert.Same(arrItems(2), objList(1))
-        ' "c" still carries Index 2, which is now past the end: the removal is refused.
+        objList.Remove(0)
+        Assert.Same(arrItems(2), objList("c"))
         objList.Remove("c")
+        Assert.Equal({arrItems(1), arrItems(3)}, objList.Cast(Of CCharacter))
+        objList.Remove("d")
         objList.Remove(-1)
-        Assert.Equal({"Index not valid!", "Index not valid!"}, Dialogs.Messages)
-        Assert.Equal(2, objList.Count)
+        Assert.Equal({"Index not valid!"}, Dialogs.Messages)
+        Assert.Equal({arrItems(1)}, objList.Cast(Of CCharacter))
     End Sub
 End Class

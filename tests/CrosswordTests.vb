@@ -59,6 +59,12 @@ Public Class CrosswordTests
         Assert.Equal(5, objActivity.WordList.Cast(Of CWordItem).Count(Function(w) w.Active))
         objActivity.General.ActivityMaximumWords = "many"
         Assert.Equal("25", objActivity.General.ActivityMaximumWords)
+        For i = 0 To 11
+            objActivity.Display.CheckedListBox.SetItemChecked(i, False)
+        Next
+        Workspace.mnuGenerate.PerformClick()
+        Assert.All(Dialogs.Messages, Sub(m) Assert.Contains("could not be placed", m))
+        Assert.DoesNotContain(objActivity.WordList.Cast(Of CWordItem), Function(w) w.Active)
     End Sub
 
     <Fact>
@@ -116,6 +122,23 @@ Public Class CrosswordTests
         Workspace.mnuPreviousPage.PerformClick()
         Assert.Equal(0, objActivity.CurrentPage)
         Assert.False(Workspace.mnuPreviousPage.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub AShorterClueColumnThatBreaksElsewhereStillPlacesEveryClue()
+        Dim objActivity = NewCrossword()
+        ' Across: a clue too tall for page 1, then 26 one-line clues, filling pages 2 and 3.
+        ' Down is shorter in all, but two of its clues never share a page, so it needs page 4.
+        objActivity.MyCrosswords.Clear()
+        For i = 1 To 30
+            Dim intWords = If(i = 1, 120, If(i > 27, 70, 1))
+            objActivity.MyCrosswords.Add(New CCrossword With {.Word = "w", .Orientation = If(i > 27, "down", "across"), .IndexNumber = i, .Clue = String.Join(" ", Enumerable.Repeat("clue", intWords))})
+        Next
+        objActivity.Clues.CluesFont = "Arial, 20pt"
+        Assert.Empty(Dialogs.Messages)
+        Assert.Equal(4, objActivity.Pages.Count)
+        Assert.Equal(objActivity.Pages.Count, objActivity.MyClues.Tables.Count)
+        Assert.Equal(32, objActivity.MyClues.Tables.Cast(Of CTable).Sum(Function(t) t.Cells.Count))
     End Sub
 
     <Fact>
