@@ -2,9 +2,7 @@ Option Strict On
 Option Explicit On
 
 Imports System.Security.Cryptography
-Imports ZallaLor.CrosswordFactory.MDataGridMethods
 Imports System.Reflection
-Imports PrintAdjust
 
 Namespace MyStructures
 Public Structure WizardOptions
