@@ -540,10 +540,8 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
 
             Dim i As Integer = 0
             Dim c As Integer = 0
-            Dim intTotalCells As Integer = 0
             Dim intMaxCol As Integer = 0
             Dim intMaxRow As Integer = 0
-            Dim intIndex As Integer = 0
 
             Dim objCell As CCell
             Dim objColumn As CColumn
@@ -552,7 +550,6 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
 
             intMaxCol = Me.General.GridColumns
             intMaxRow = Me.General.GridRows
-            intTotalCells = intMaxRow * (intMaxCol)
 
             For i = 0 To intMaxRow - 1
                 For c = 0 To intMaxCol - 1
@@ -601,16 +598,10 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
 
             Dim c As Integer = 0
             Dim i As Integer = 0
-            Dim intTotalCells As Integer = 0
             Dim intMaxCol As Integer = 0
             Dim intMaxRow As Integer = 0
             Dim intMaxRows As Integer = 0
             Dim intIndex As Integer = 0
-            Dim sngWidth As Single = 0.0!
-            Dim sngLeft As Single = 0.0!
-            Dim sngHeight As Single = 0.0!
-            Dim sngTop As Single = 0.0!
-            Dim sngMargin As Single = 0.0!
             Dim intCellSize As Integer = 0
 
             Dim objCell As CCell
@@ -710,7 +701,6 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
 
             Dim c As Integer = 0
             Dim i As Integer = 0
-            Dim intTotalCells As Integer = 0
             Dim intMaxCol As Integer = 0
             Dim intMaxRow As Integer = 0
             Dim intIndex As Integer = 0
@@ -723,7 +713,6 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
             m_intStartRows += 1
             intMaxRow = m_intStartRows
             intMaxCol = TempCrosswordTable.Columns.Count
-            intTotalCells = intMaxRow * (intMaxCol)
 
             ' Set the columns width and cell lengths to fit work area
             TempCrosswordTable.Cells.Clear()
@@ -846,7 +835,6 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
         Try
 
             Dim objCell As CCell
-            Dim f As Font
 
             ' Set the Grid cell background colors
             For Each objCell In CrosswordTable.Cells
@@ -894,11 +882,9 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
         Try
 
             Dim c As Integer = 0
-            Dim i As Integer = 0
             Dim intMaxRows As Integer = 0
             Dim intMaxCol As Integer = 0
             Dim intLastColumn As Integer = 0
-            Dim intLastRow As Integer = 0
             Dim vbRow As Integer = 0
 
             Dim sngRowHeight As Single = 0.0!
@@ -929,7 +915,6 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
             intNumberCellsOnShortSide = Integer.Parse(Me.General.SquareSize) * 2
             intMaxRows = CrosswordTable.Rows.Count
             intMaxCol = CrosswordTable.Columns.Count
-            intLastRow = intMaxRows - 1
 
             sngWidth = intMaxCol * intNumberCellsOnShortSide
             sngHeight = intMaxRows * intNumberCellsOnShortSide
@@ -1249,9 +1234,6 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
             Dim intFirstCol As Integer
             Dim intLastCol As Integer
 
-            Dim intTotal As Integer = 0
-            Dim intMaxRow As Integer = 0
-            Dim intMaxCol As Integer = 0
             Dim intFinalRows As Integer = 0
             Dim intFinalCols As Integer = 0
             Dim blnEmpty As Boolean = False
@@ -1323,7 +1305,6 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
             ' Reset both the number of Rows and Columns
             intFinalRows = intLastRow - intFirstRow + 1
             intFinalCols = intLastCol - intFirstCol + 1
-            intTotal = intFinalRows * intFinalCols
             Me.General.GridRows = intFinalRows
             Me.General.GridColumns = intFinalCols
 
@@ -1395,7 +1376,6 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
             ' Initialize Crossword Factory Variables Here
             Dim a As Integer = 0
             Dim a2 As Integer = 0
-            Dim c As Integer = 0
             Dim df As Integer = 0
             Dim i As Integer = 0
             Dim k As Integer = 0
@@ -1403,14 +1383,9 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
             Dim q As Integer = 0
             Dim v As Integer = 0
             Dim vbCharIndex As Integer = 0
-            Dim GridTotal As Integer = 0
             Dim strWordHoriz As String = ""
             Dim blnCrossed As Boolean = False
-            Dim connected As Boolean = False
-            Dim listOfNonUsed As New CDataCollection
             Dim arrIgnore() As Char = New Char() {" "c, "-"c, "'"c, "."c, ","c, "’"c}
-            Dim arrIgnoreb() As Char = New Char() {"-"c, "'"c, "’"c, "."c, ","c}
-            Dim fullfill As Boolean = True
             Dim intStepSize As Integer = 0
             Dim intRowPasses As Integer = 0
 
@@ -1467,9 +1442,6 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
 
                         UnplacedWords.Add(objNewCrossword)
                     Next
-
-                    ' Count the Grid Cells
-                    GridTotal = TempCrosswordTable.Cells.Count
 
                     ' Reset the cells, but keep the Column and Row collections
                     For Each objTableCell In TempCrosswordTable.Cells
@@ -1603,8 +1575,6 @@ StartOver:
 
             '...before throwing out any unplaced words, synchronize UnplacedWords with 
             '   DefaultWordList
-            c = 0
-            c = UnplacedWords.Count
 
             ' Synchronize UnplacedWords with WorkingWordList
             For Each objSortedWord As CWordItem In WorkingWordList
@@ -1638,15 +1608,12 @@ StartOver:
 
         Try
 
-            Dim c As Integer
             Dim i As Integer
             Dim vbCol As Integer
             Dim vbRow As Integer
             Dim intMaxRows As Integer
             Dim intMaxCol As Integer
-            Dim intRowCount As Integer
             Dim loCount As Integer
-            Dim vbCharIndex As Integer
             Dim objNewCrossword As CCrossword
             Dim strWord As String
             Dim arrSort() As Integer
@@ -1689,9 +1656,6 @@ StartOver:
                 objRandom = New CRandomGenerator
                 ReDim arrSort((objTable.Cells.Count) - 1)
                 objRandom.RandomNumbers(arrSort)
-
-                vbCharIndex = 0
-                intRowCount = 0
 
                 'Loop the cells collection
                 For i = 0 To objTable.Cells.Count - 1
@@ -1763,13 +1727,6 @@ StartOver:
                                 End If
                             End If
                         End If
-                    End If
-
-                    ' Maintain column count
-                    vbCharIndex = vbCharIndex + 1
-                    If vbCharIndex = intMaxCol Then
-                        intRowCount = intRowCount + 1
-                        vbCharIndex = 0
                     End If
 
                 Next
@@ -1975,7 +1932,6 @@ StartOver:
             Dim intChar As Integer = 0
             Dim countBefore As Integer = 0      ' Number of letters above the crossing letter
             Dim countAfter As Integer = 0       ' Number of letters below the crossing letter
-            Dim blnCheck As Boolean = False
             Dim vbCell As Integer = 0
             Dim intNewWordRow As Integer = 0
             Dim vbLen As Integer = objNewCrossword.Characters.Count
@@ -2435,25 +2391,14 @@ StartOver:
 
         Try
             Dim i As Integer
-            Dim intTotal As Integer
             Dim strWordList As String
-            Dim strWord As String
 
             If UnplacedWords.Count > 0 Then
-                i = 0
-                intTotal = UnplacedWords.Count
                 strWordList = String.Empty
 
                 For i = 0 To UnplacedWords.Count - 1
                     strWordList = strWordList & "    " & UnplacedWords(i).Word & vbCr & vbLf
                 Next
-
-                If UnplacedWords.Count = 1 Then
-                    strWord = " word"
-                Else
-                    strWord = " words"
-                End If
-
 
                 System.Windows.Forms.MessageBox.Show("The words listed below could not be placed in the Crossword." _
                     & vbCrLf & "To place all the words, try generating a new Crossword or " _
@@ -2479,8 +2424,6 @@ StartOver:
             Me.LoadCommonActivitySettings(strFilePath)
 
             Dim objCollectionA As New CDataCollection
-            Dim objCollectionB As New CDataCollection
-            Dim objCollectionC As New CDataCollection
             Dim objItem As CDataItem
             Dim objDoc As XPathDocument
             Dim objNav As XPathNavigator
@@ -2826,7 +2769,6 @@ StartOver:
     Private Sub GetActivityData()
 
         Try
-            Dim vbRow As Integer
             Dim strFilePath As String
             Dim objDoc As XPathDocument
             Dim objNav As XPathNavigator
@@ -2835,7 +2777,7 @@ StartOver:
             Dim objCrosswords As CCrosswordsCollection
             Dim objCrossword As CCrossword
             Dim strTitle As String
-            Dim objIterA, objIterB, objIterC, objIterD, objIterE As XPathNodeIterator
+            Dim objIterA, objIterB, objIterC, objIterD As XPathNodeIterator
             Dim objReader As System.Xml.XmlTextReader = Nothing
 
             If Me.ActivityFilePath = String.Empty Then
@@ -3071,13 +3013,11 @@ StartOver:
             Dim sngY2 As Single
             Dim sngWidth As Single
             Dim sngHeight As Single
-            Dim sngRoundingRadius As Single
             Dim sngLineWidth As Single
             Dim objPen As System.Drawing.Pen
             Dim objFont As Font
             Dim objSolidBrush As SolidBrush
             Dim objRectF As RectangleF
-            Dim objRect As Rectangle
 
             MyClues.Draw(intPageNumber, objGraphics, intLeftOffSet, intTopOffSet, sngZoom, objStringFormat)
 
@@ -3187,7 +3127,6 @@ StartOver:
                             sngWidth = objLabel.Width * sngZoom
                             sngHeight = objLabel.Height * sngZoom
                             objRectF = New RectangleF(sngX1, sngY1, sngWidth, sngHeight)
-                            objRect = New Rectangle(sngX1, sngY1, sngWidth, sngHeight)
                             objFont = New Font(objLabel.Font.Name, objLabel.Font.Size * sngZoom, objLabel.Font.Style)
                             objStringFormat.LineAlignment = objLabel.Format.LineAlignment
                             objStringFormat.Alignment = objLabel.Format.Alignment
@@ -3223,7 +3162,6 @@ StartOver:
                                 sngWidth = objLabel.Width * sngZoom
                                 sngHeight = objLabel.Height * sngZoom
                                 objRectF = New RectangleF(sngX1, sngY1, sngWidth, sngHeight)
-                                objRect = New Rectangle(sngX1, sngY1, sngWidth, sngHeight)
                                 objFont = New Font(objLabel.Font.Name, objLabel.Font.Size * sngZoom, objLabel.Font.Style)
                                 objStringFormat.LineAlignment = objLabel.Format.LineAlignment
                                 objStringFormat.Alignment = objLabel.Format.Alignment
@@ -3254,7 +3192,6 @@ StartOver:
                                 sngWidth = objLabel.Width * sngZoom
                                 sngHeight = objLabel.Height * sngZoom
                                 objRectF = New RectangleF(sngX1, sngY1, sngWidth, sngHeight)
-                                objRect = New Rectangle(sngX1, sngY1, sngWidth, sngHeight)
                                 objFont = New Font(objLabel.Font.Name, objLabel.Font.Size * sngZoom, objLabel.Font.Style)
                                 objStringFormat.LineAlignment = objLabel.Format.LineAlignment
                                 objStringFormat.Alignment = objLabel.Format.Alignment

@@ -172,8 +172,6 @@ Public Class CCrosswordClues
             Dim objCrossword As CCrossword
             Dim objCell As CCell
             Dim objLabel As CLabel
-            Dim objLabels As CLabelCollection
-            Dim objCellTemp As CCell
 
             'Clear existing clues
             Me.CluesAcross.Clear()
@@ -205,7 +203,6 @@ Public Class CCrosswordClues
 			intCrosswords = 0
 			' The first cell of each column is the heading. Its number label is empty, and
 			' FormatClues styles index 0 with the heading font.
-			objLabels = New CLabelCollection
 			objCell = New CCell
 			objLabel = New CLabel
 			objCell.Labels.Add(objLabel)
@@ -285,17 +282,12 @@ Public Class CCrosswordClues
 			'Copy to CluesAll array
 			'Used when customizing crossword clues
 			For Each objCell In Me.CluesAcross
-				' The new CCell is replaced at once by a reference. CluesAll holds the same cell
-				' objects as CluesAcross and CluesDown, so an edit through any of them shows in
-				' the others.
-				objCellTemp = New CCell
-				objCellTemp = objCell
-				Me.CluesAll.Add(objCellTemp)
+				' CluesAll holds the same cell objects as CluesAcross and CluesDown, so an edit
+				' through any of them shows in the others.
+				Me.CluesAll.Add(objCell)
 			Next
 			For Each objCell In Me.CluesDown
-				objCellTemp = New CCell
-				objCellTemp = objCell
-				Me.CluesAll.Add(objCellTemp)
+				Me.CluesAll.Add(objCell)
 			Next
 
 			'Draw clues
@@ -428,7 +420,6 @@ Public Class CCrosswordClues
             Dim objCells As CCellCollection
             Dim objTable As CTable
             Dim objLabel As CLabel
-            Dim objCellTemp As CCell
             Dim objTableTemp As CTable
             Dim objWorkAreaTemp As CTable
             Dim sngTop As Single
@@ -615,13 +606,10 @@ Public Class CCrosswordClues
             Dim objCell As CCell
             Dim objLabel As CLabel
             Dim objFont As Font
-            Dim objPen As Pen
             Dim objBrush As SolidBrush
-            Dim objRectangle As Rectangle
             Dim objRectangleF As RectangleF
             Dim sngRectangleX, sngRectangleY As Single
             Dim sngRectangleWidth, sngRectangleHeight As Single
-            Dim sngRectangleD, sngRectangleW As Single
 
             If Not Me.Visible Then Exit Sub
 

@@ -143,7 +143,6 @@ Public Class CWordListActivity
 
     Public Sub UpdateWordList()
         Dim intWordCounter As Integer
-        Dim intWordListCounter As Integer
         Dim intWordListTotal As Integer
         Dim intMaxWords As Integer
         Dim bolItemChecked As Boolean
@@ -151,7 +150,6 @@ Public Class CWordListActivity
 
         Try
             intWordCounter = 0
-            intWordListCounter = 0
             intMaxWords = GetMaximumWords()
             bolItemChecked = False
 
@@ -210,7 +208,6 @@ Public Class CWordListActivity
         Dim arrRandomNumbers() As Integer
         ' Empty until words are copied in, so no ticked words give an empty working list.
         Dim arrIntegerList() As Integer = New Integer() {}
-        Dim intRandomList As Integer
         Dim objRandomNumbers As CRandomGenerator
         Dim selwords As CWordList
         Dim selword As CWordItem
@@ -219,7 +216,6 @@ Public Class CWordListActivity
 
         Try
             intWordCounter = 0
-            intRandomList = 0
             intMaxWords = GetMaximumWords()
             WorkingWordList.Clear()
             If WordList.Count < 1 Then
@@ -245,7 +241,6 @@ Public Class CWordListActivity
             ' every value must lie between 0 and selwords.Count - 1.
             ReDim arrRandomNumbers(selwords.Count - 1)
             objRandomNumbers.RandomNumbers(arrRandomNumbers)
-            Dim intWordCount As Integer = 0
             ' Redimension the integer list to the size of the MAXIMUM number of words.
             For intWordCounter = 0 To arrRandomNumbers.Length - 1
                 ReDim Preserve arrIntegerList(intWordCounter)
@@ -300,13 +295,11 @@ Public Class CWordListActivity
     End Sub
 
     Public Sub LoadPlacedWordList()
-        Dim intWordCounter As Integer
         Dim item As CWordItem
         Dim tmpitem As CWordItem
         Dim ex As Exception
 
         Try
-            intWordCounter = 0
             PlacedWordList.Clear()
             If WordList.Count > 0 Then
                 For Each tmpitem In WordList
@@ -321,7 +314,6 @@ Public Class CWordListActivity
                     End If
                 Next
             End If
-            intWordCounter = PlacedWordList.Count
 
         Catch ex
             HandleException(m_strModuleName, ex)
