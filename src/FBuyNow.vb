@@ -17,7 +17,7 @@ Public Class FBuyNow : Inherits System.Windows.Forms.Form
 
     End Sub
 
-    Public Event OpenBrowser(ByVal sender As Object, ByVal e As ZallaLor.CrosswordFactory.MyEventArgs.OpenBrowswerEventArgs)
+    Public Event OpenBrowser(ByVal sender As Object, ByVal e As ZallaLor.CrosswordFactory.MyEventArgs.OpenBrowserEventArgs)
     ''' <summary>
     ''' Defaults to False. Only the buy-now click sets it to True.
     ''' </summary>

@@ -19,7 +19,7 @@ Namespace MyEventArgs
         End Property
     End Class
 
-    Public Class OpenBrowswerEventArgs
+    Public Class OpenBrowserEventArgs
         Inherits EventArgs
     End Class
 
