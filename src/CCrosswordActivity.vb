@@ -788,7 +788,7 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
         Try
 
             Dim intTotal As Integer = 0
-            Dim vbRow As Integer = 0
+            Dim intCrosswordNumber As Integer = 0
             Dim intAcrossNumber As Integer = 0
             Dim intDownNumber As Integer = 0
 
@@ -812,8 +812,8 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
                         MyCrosswords(intAcrossNumber).IndexNumber = intTotal
                         MyCrosswords(intDownNumber).IndexNumber = intTotal
                     Else
-                        vbRow = Integer.Parse(objCell.Labels(0).Text)
-                        MyCrosswords(vbRow).IndexNumber = intTotal
+                        intCrosswordNumber = Integer.Parse(objCell.Labels(0).Text)
+                        MyCrosswords(intCrosswordNumber).IndexNumber = intTotal
                     End If
 
                     objCell.Labels(0).Text = intTotal.ToString
@@ -885,7 +885,7 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
             Dim intMaxRows As Integer = 0
             Dim intMaxCol As Integer = 0
             Dim intLastColumn As Integer = 0
-            Dim vbRow As Integer = 0
+            Dim intRow As Integer = 0
 
             Dim sngRowHeight As Single = 0.0!
             Dim sngColumnWidth As Single = 0.0!
@@ -989,7 +989,7 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
             Next
 
             intLastColumn = 0
-            vbRow = 0
+            intRow = 0
             ' Determine which squares should be filled: Squares which do not have a neighbor in each of 4 directions
             '   is a non-essential square and should be filled.
             For c = 0 To CrosswordTable.Cells.Count - 1
@@ -1015,14 +1015,14 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
                     End If
 
                     ' Is there a square above?
-                    If vbRow <> 0 Then
+                    If intRow <> 0 Then
                         If CrosswordTable.Cells(c - intMaxCol).Labels(1).AnswerText <> String.Empty Then
                             blnTopClear = True
                         End If
                     End If
 
                     ' Is there a square below?
-                    If vbRow <> intMaxRows - 1 Then
+                    If intRow <> intMaxRows - 1 Then
                         If CrosswordTable.Cells(c + intMaxCol).Labels(1).AnswerText <> String.Empty Then
                             blnBottomClear = True
                         End If
@@ -1048,7 +1048,7 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
                 ' Maintain column count
                 intLastColumn = intLastColumn + 1
                 If intLastColumn = intMaxCol Then
-                    vbRow = vbRow + 1
+                    intRow = intRow + 1
                     intLastColumn = 0
                 End If
 
@@ -1374,16 +1374,14 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
         Try
 
             ' Initialize Crossword Factory Variables Here
-            Dim a As Integer = 0
-            Dim a2 As Integer = 0
-            Dim df As Integer = 0
+            Dim intCrossState As Integer = 0
+            Dim intRound As Integer = 0
+            Dim intTry As Integer = 0
             Dim i As Integer = 0
-            Dim k As Integer = 0
-            Dim l As Integer = 0
-            Dim q As Integer = 0
-            Dim v As Integer = 0
-            Dim vbCharIndex As Integer = 0
-            Dim strWordHoriz As String = ""
+            Dim intRowPass As Integer = 0
+            Dim intAttempt As Integer = 0
+            Dim intChar As Integer = 0
+            Dim strWord As String = ""
             Dim blnCrossed As Boolean = False
             Dim arrIgnore() As Char = New Char() {" "c, "-"c, "'"c, "."c, ","c, "’"c}
             Dim intStepSize As Integer = 0
@@ -1403,17 +1401,17 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
             If intRowPasses < 1 Then intRowPasses = 1
             intStepSize = 50 \ (intRowPasses + 1)
 
-            For k = 0 To intRowPasses - 1
+            For intRowPass = 0 To intRowPasses - 1
                 Me.IncrementProgressBar(intStepSize)
                 ' Add another row to the array
                 Me.AddRowToGrid()
 
-                l = 0
+                intAttempt = 0
                 Do
 
-                    If l <> 0 Then
+                    If intAttempt <> 0 Then
                         If UnplacedWords.Count = 0 Then
-                            Me.IncrementProgressBar(50 - ((k + 1) * intStepSize))
+                            Me.IncrementProgressBar(50 - ((intRowPass + 1) * intStepSize))
                             GoTo StartOver
                         End If
                     End If
@@ -1429,16 +1427,16 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
                     objRandom.RandomNumbers(arraySort)
 
                     'Insert the WordItem objects into UnplacedWords in Random order
-                    For a = 0 To WorkingWordList.Count - 1
+                    For i = 0 To WorkingWordList.Count - 1
                         objNewCrossword = New CCrossword
-                        objNewCrossword.Word = WorkingWordList.Item(arraySort(a)).Word
-                        strWordHoriz = WorkingWordList.Item(arraySort(a)).Word
-                        Do While strWordHoriz.IndexOfAny(arrIgnore) >= 0
-                            strWordHoriz = strWordHoriz.Remove(strWordHoriz.IndexOfAny(arrIgnore), 1)
+                        objNewCrossword.Word = WorkingWordList.Item(arraySort(i)).Word
+                        strWord = WorkingWordList.Item(arraySort(i)).Word
+                        Do While strWord.IndexOfAny(arrIgnore) >= 0
+                            strWord = strWord.Remove(strWord.IndexOfAny(arrIgnore), 1)
                         Loop
-                        objNewCrossword.ModifiedWord = strWordHoriz
-                        objNewCrossword.Clue = WorkingWordList.Item(arraySort(a)).Clue
-                        objNewCrossword.WordNumber = WorkingWordList.Item(arraySort(a)).WordNumber
+                        objNewCrossword.ModifiedWord = strWord
+                        objNewCrossword.Clue = WorkingWordList.Item(arraySort(i)).Clue
+                        objNewCrossword.WordNumber = WorkingWordList.Item(arraySort(i)).WordNumber
 
                         UnplacedWords.Add(objNewCrossword)
                     Next
@@ -1452,55 +1450,55 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
 
                     MyCrosswords.Clear()
                     'Loop the cells collection backwards
-                    a = 0   ' State of what crosses...
+                    intCrossState = 0   ' State of what crosses...
                     For i = UnplacedWords.Count - 1 To 0 Step -1
 
                         'Create the word object...
                         objNewCrossword = New CCrossword
                         objNewCrossword.Word = UnplacedWords.Item(i).ModifiedWord
                         objNewCrossword.Clue = UnplacedWords.Item(i).Clue
-                        strWordHoriz = objNewCrossword.Word
+                        strWord = objNewCrossword.Word
                         blnCrossed = False
 
                         ' Populate 'characters' from word
-                        For v = 0 To strWordHoriz.Length - 1
+                        For intChar = 0 To strWord.Length - 1
                             objCharacter = New CCharacter
-                            objCharacter.Character = strWordHoriz.Chars(v).ToString.ToLower
-                            objCharacter.CharOriginalCase = strWordHoriz.Chars(v)
+                            objCharacter.Character = strWord.Chars(intChar).ToString.ToLower
+                            objCharacter.CharOriginalCase = strWord.Chars(intChar)
                             objNewCrossword.Characters.Add(objCharacter)
                         Next
 
                         'Find a cross (only once per loop)
-                        For df = 0 To 1
-                            Select Case a
+                        For intTry = 0 To 1
+                            Select Case intCrossState
                                 Case 0
                                     'Place the first word
                                     If Me.PlaceFirstWord(objNewCrossword) = True Then
-                                        a = 2
+                                        intCrossState = 2
                                         blnCrossed = True
                                         Exit For
                                     Else
                                         'Does not fit, try again
-                                        a = 0
+                                        intCrossState = 0
                                         Exit For
                                     End If
                                 Case 1
                                     'Cross vertical
                                     If Me.FindVerticalWordToCross(objNewCrossword) = True Then
-                                        a = 2
+                                        intCrossState = 2
                                         blnCrossed = True
                                         Exit For
                                     Else
-                                        a = 2
+                                        intCrossState = 2
                                     End If
                                 Case 2
                                     'Cross horizontal
                                     If Me.FindHorizontalWordToCross(objNewCrossword) = True Then
-                                        a = 1
+                                        intCrossState = 1
                                         blnCrossed = True
                                         Exit For
                                     Else
-                                        a = 1
+                                        intCrossState = 1
                                     End If
                             End Select
                         Next
@@ -1508,7 +1506,7 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
                         'If the word was placed, remove it...
                         If blnCrossed Then UnplacedWords.RemoveAt(i)
                     Next
-                    For a2 = 0 To 2
+                    For intRound = 0 To 2
                         'Now add in the rest of the words...
                         For i = UnplacedWords.Count - 1 To 0 Step -1
 
@@ -1516,37 +1514,37 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
                             objNewCrossword = New CCrossword
                             objNewCrossword.Word = UnplacedWords.Item(i).ModifiedWord
                             objNewCrossword.Clue = UnplacedWords.Item(i).Clue
-                            strWordHoriz = objNewCrossword.Word
+                            strWord = objNewCrossword.Word
                             blnCrossed = False
 
                             ' Populate 'characters' from word
-                            For q = 0 To strWordHoriz.Length - 1
+                            For intChar = 0 To strWord.Length - 1
                                 objCharacter = New CCharacter
-                                objCharacter.Character = strWordHoriz.Chars(q).ToString.ToLower
-                                objCharacter.CharOriginalCase = strWordHoriz.Chars(q)
+                                objCharacter.Character = strWord.Chars(intChar).ToString.ToLower
+                                objCharacter.CharOriginalCase = strWord.Chars(intChar)
                                 objNewCrossword.Characters.Add(objCharacter)
                             Next
 
                             'Find a cross (only once per loop)
-                            For vbCharIndex = 0 To 1
-                                Select Case a
+                            For intTry = 0 To 1
+                                Select Case intCrossState
                                     Case 1
                                         'Cross vertical
                                         If Me.FindVerticalWordToCross(objNewCrossword) = True Then
-                                            a = 2
+                                            intCrossState = 2
                                             blnCrossed = True
                                             Exit For
                                         Else
-                                            a = 2
+                                            intCrossState = 2
                                         End If
                                     Case 2
                                         'Cross horizontal
                                         If Me.FindHorizontalWordToCross(objNewCrossword) = True Then
-                                            a = 1
+                                            intCrossState = 1
                                             blnCrossed = True
                                             Exit For
                                         Else
-                                            a = 1
+                                            intCrossState = 1
                                         End If
                                 End Select
                             Next
@@ -1556,8 +1554,8 @@ Public Property Hints() As ZallaLor.CrosswordFactory.CHintsProperties
 
                         Next
                     Next
-                    l += 1
-                Loop While l <= 10
+                    intAttempt += 1
+                Loop While intAttempt <= 10
             Next
 
 StartOver:
@@ -1609,11 +1607,11 @@ StartOver:
         Try
 
             Dim i As Integer
-            Dim vbCol As Integer
-            Dim vbRow As Integer
+            Dim intCol As Integer
+            Dim intRow As Integer
             Dim intMaxRows As Integer
             Dim intMaxCol As Integer
-            Dim loCount As Integer
+            Dim intWordIndex As Integer
             Dim objNewCrossword As CCrossword
             Dim strWord As String
             Dim arrSort() As Integer
@@ -1634,13 +1632,13 @@ StartOver:
 
             ' Randomy select each word in UnplacedWords collection - using UnplacedWords collection
             '   based on lack of available space to place a word in the Crossword area.
-            For loCount = UnplacedWords.Count - 1 To 0 Step -1
+            For intWordIndex = UnplacedWords.Count - 1 To 0 Step -1
 
                 objNewCrossword = New CCrossword
 
                 ' Assign word to process
-                objNewCrossword.Word = UnplacedWords.Item(loCount).ModifiedWord
-                objNewCrossword.Clue = UnplacedWords.Item(loCount).Clue
+                objNewCrossword.Word = UnplacedWords.Item(intWordIndex).ModifiedWord
+                objNewCrossword.Clue = UnplacedWords.Item(intWordIndex).Clue
 
                 ' Populate 'characters' from word
                 strWord = objNewCrossword.Word
@@ -1661,8 +1659,8 @@ StartOver:
                 For i = 0 To objTable.Cells.Count - 1
 
                     ' Assign column and row values
-                    vbCol = objTable.Cells(arrSort(i)).ColNumber
-                    vbRow = objTable.Cells(arrSort(i)).RowNumber
+                    intCol = objTable.Cells(arrSort(i)).ColNumber
+                    intRow = objTable.Cells(arrSort(i)).RowNumber
 
                     'GetHorizontal Word...
                     blnTopFilled = False
@@ -1674,7 +1672,7 @@ StartOver:
                     If objTable.Cells(arrSort(i)).Labels(1).Text = String.Empty Then
 
                         ' Is there a square to the left?
-                        If vbCol <> 0 Then
+                        If intCol <> 0 Then
                             If objTable.Cells(arrSort(i) - 1).Labels(1).Text = String.Empty Then
                                 blnLeftFilled = True
                             End If
@@ -1683,7 +1681,7 @@ StartOver:
                         End If
 
                         ' Is there a square to the right?
-                        If vbCol <> intMaxCol - 1 Then
+                        If intCol <> intMaxCol - 1 Then
                             If objTable.Cells(arrSort(i) + 1).Labels(1).Text = String.Empty Then
                                 blnRightFilled = True
                             End If
@@ -1692,7 +1690,7 @@ StartOver:
                         End If
 
                         ' Is there a square above?
-                        If vbRow <> 0 Then
+                        If intRow <> 0 Then
                             If objTable.Cells(arrSort(i) - intMaxCol).Labels(1).Text = String.Empty Then
                                 blnBottomFilled = True
                             End If
@@ -1701,7 +1699,7 @@ StartOver:
                         End If
 
                         ' Is there a square below?
-                        If vbRow <> intMaxRows - 1 Then
+                        If intRow <> intMaxRows - 1 Then
                             If objTable.Cells(arrSort(i) + intMaxCol).Labels(1).Text = String.Empty Then
                                 blnTopFilled = True
                             End If
@@ -1714,15 +1712,15 @@ StartOver:
                         If blnLeftFilled And blnRightFilled And blnBottomFilled And blnTopFilled Then
 
                             ' Try to place word horizontally as an Across word
-                            If CheckHorizontalFit(objNewCrossword, vbCol, vbRow, 0) Then
-                                If PlaceHorizontalWord(objNewCrossword, vbRow, vbCol) Then
-                                    UnplacedWords.RemoveAt(loCount)
+                            If CheckHorizontalFit(objNewCrossword, intCol, intRow, 0) Then
+                                If PlaceHorizontalWord(objNewCrossword, intRow, intCol) Then
+                                    UnplacedWords.RemoveAt(intWordIndex)
                                     Exit For
                                 End If
-                            ElseIf CheckVerticalFit(objNewCrossword, vbCol, vbRow, 0) Then
+                            ElseIf CheckVerticalFit(objNewCrossword, intCol, intRow, 0) Then
                                 ' Try to place word vertically as a Down word
-                                If PlaceVerticalWord(objNewCrossword, vbCol, vbRow) Then
-                                    UnplacedWords.RemoveAt(loCount)
+                                If PlaceVerticalWord(objNewCrossword, intCol, intRow) Then
+                                    UnplacedWords.RemoveAt(intWordIndex)
                                     Exit For
                                 End If
                             End If
@@ -1748,34 +1746,34 @@ StartOver:
         Try
 
             Dim i As Integer = 0
-            Dim vbRow As Integer = 0
-            Dim vbCol As Integer = 0
+            Dim intRow As Integer = 0
+            Dim intCol As Integer = 0
             Dim intCellIndex As Integer = 0
-            Dim k As Integer = 0
+            Dim intLength As Integer = 0
 
             ' ------------------------------------------------------------------
             ' Place First Word in Grid
             ' ------------------------------------------------------------------
 
             ' Place the first word into the Grid row and col, and save
-            ' to TempVBCrossword variable 
-            k = objNewCrossword.Characters.Count
-            If k > TempCrosswordTable.Columns.Count Then
+            ' to TempCrosswordTable 
+            intLength = objNewCrossword.Characters.Count
+            If intLength > TempCrosswordTable.Columns.Count Then
                 Return False
             End If
 
-            vbRow = CInt(TempCrosswordTable.Rows.Count / 2) - 1
-            vbCol = CInt(TempCrosswordTable.Columns.Count / 2) - CInt(k / 2) - 1
-            If vbRow < 0 Then vbRow = 0
-            If vbCol < 0 Then vbCol = 0
+            intRow = CInt(TempCrosswordTable.Rows.Count / 2) - 1
+            intCol = CInt(TempCrosswordTable.Columns.Count / 2) - CInt(intLength / 2) - 1
+            If intRow < 0 Then intRow = 0
+            If intCol < 0 Then intCol = 0
 
-            objNewCrossword.Row = vbRow
+            objNewCrossword.Row = intRow
 
-            For i = 0 To k - 1
-                objNewCrossword.Characters.Item(i).Row = vbRow
-                objNewCrossword.Characters.Item(i).Column = vbCol + i
+            For i = 0 To intLength - 1
+                objNewCrossword.Characters.Item(i).Row = intRow
+                objNewCrossword.Characters.Item(i).Column = intCol + i
 
-                intCellIndex = TempCrosswordTable.Rows(vbRow).Cells(vbCol + i).BaseIndex
+                intCellIndex = TempCrosswordTable.Rows(intRow).Cells(intCol + i).BaseIndex
                 If i = 0 Then
                     CCrossword.CrosswordNumber = 0
                     TempCrosswordTable.Cells(intCellIndex).Labels(0).Text = CCrossword.CrosswordNumber.ToString
@@ -1932,12 +1930,12 @@ StartOver:
             Dim intChar As Integer = 0
             Dim countBefore As Integer = 0      ' Number of letters above the crossing letter
             Dim countAfter As Integer = 0       ' Number of letters below the crossing letter
-            Dim vbCell As Integer = 0
+            Dim intCellIndex As Integer = 0
             Dim intNewWordRow As Integer = 0
-            Dim vbLen As Integer = objNewCrossword.Characters.Count
+            Dim intLength As Integer = objNewCrossword.Characters.Count
 
             Dim intNewWordStartRow As Integer = 0   ' = intRow - CharacterIndex
-            Dim intNewWordEndRow As Integer = 0     ' = intRow + (vbLen - CharacterIndex - 1)
+            Dim intNewWordEndRow As Integer = 0     ' = intRow + (intLength - CharacterIndex - 1)
 
             ' Set count of numbers of characters before and after matching word
             countBefore = intCharIndex
@@ -1949,7 +1947,7 @@ StartOver:
             ' Determine the last row of newly placed word based on match row plus 
             ' the number of characters remaining in the new word after the 
             ' character index
-            intNewWordEndRow = intRow + (vbLen - intCharIndex - 1)
+            intNewWordEndRow = intRow + (intLength - intCharIndex - 1)
 
             ' Check if the character will fit above the other word, if the word begins at row 0
             If countBefore > intRow Then
@@ -1963,14 +1961,14 @@ StartOver:
             ' Loop through the word to be placed backwards, from the character above
             '   the letter it crosses to the first letter of the word.
             For intChar = intCharIndex - 1 To 0 Step -1
-                vbCell = TempCrosswordTable.Columns(intCol).Cells(intNewWordRow).BaseIndex
-                If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then
+                intCellIndex = TempCrosswordTable.Columns(intCol).Cells(intNewWordRow).BaseIndex
+                If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then
                     If intChar = intCharIndex - 1 Then
                         ' The square next to the crossing letter is occupied.
                         Return False
                     Else
                         ' Does the next character match the one above it?
-                        If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> objNewCrossword.Characters(intChar).Character Then
+                        If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> objNewCrossword.Characters(intChar).Character Then
                             ' The words do NOT match at this space...Exit Function
                             Return False
                         End If
@@ -1981,8 +1979,8 @@ StartOver:
                 ' Check left and right adjacent cells
                 ' See if there is a square to the left...
                 If intCol <> 0 Then
-                    vbCell = TempCrosswordTable.Columns(intCol - 1).Cells(intNewWordRow).BaseIndex
-                    If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then
+                    intCellIndex = TempCrosswordTable.Columns(intCol - 1).Cells(intNewWordRow).BaseIndex
+                    If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then
                         ' The square to the left of this cell is not empty.
                         Return False
                     End If
@@ -1990,8 +1988,8 @@ StartOver:
 
                 ' See if there is a square to the right...
                 If intCol <> TempCrosswordTable.Columns.Count - 1 Then
-                    vbCell = TempCrosswordTable.Columns(intCol + 1).Cells(intNewWordRow).BaseIndex
-                    If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then
+                    intCellIndex = TempCrosswordTable.Columns(intCol + 1).Cells(intNewWordRow).BaseIndex
+                    If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then
                         ' The square to the right of this cell is not empty. 
                         Return False
                     End If
@@ -2004,8 +2002,8 @@ StartOver:
 
             ' Check above the first letter of the new word...
             If intNewWordStartRow <> 0 Then
-                vbCell = TempCrosswordTable.Columns(intCol).Cells(intNewWordStartRow - 1).BaseIndex
-                If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then
+                intCellIndex = TempCrosswordTable.Columns(intCol).Cells(intNewWordStartRow - 1).BaseIndex
+                If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then
                     ' If there is a word above the first letter Return false
                     Return False
                 End If
@@ -2022,38 +2020,38 @@ StartOver:
             ' Therefore, they act as buffers on both sides of the word placed vertically
             intNewWordRow = intRow + 1
 
-            For intChar = intCharIndex + 1 To vbLen - 1
+            For intChar = intCharIndex + 1 To intLength - 1
 
-                vbCell = TempCrosswordTable.Columns(intCol).Cells(intNewWordRow).BaseIndex
+                intCellIndex = TempCrosswordTable.Columns(intCol).Cells(intNewWordRow).BaseIndex
 
                 ' Check the new word's cells below match char.
-                If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then
+                If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then
                     ' The square next to the crossing letter is occupied.
                     If intChar = intCharIndex + 1 Then
                         Return False
                     End If
 
                     ' Check that all squares below in the new word match the letters already placed.
-                    If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> objNewCrossword.Characters(intChar).Character Then Return False
+                    If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> objNewCrossword.Characters(intChar).Character Then Return False
 
                 End If
 
                 ' Check left and right adjacent cells
                 ' Check square to the left
                 If intCol <> 0 Then
-                    vbCell = TempCrosswordTable.Columns(intCol - 1).Cells(intNewWordRow).BaseIndex
+                    intCellIndex = TempCrosswordTable.Columns(intCol - 1).Cells(intNewWordRow).BaseIndex
                     ' Square to the left not empty - word cannot be placed vertically at this location
-                    If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then Return False
+                    If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then Return False
 
                 End If
 
                 ' Check square to the right
                 If intCol <> TempCrosswordTable.Columns.Count - 1 Then
 
-                    vbCell = TempCrosswordTable.Columns(intCol + 1).Cells(intNewWordRow).BaseIndex
+                    intCellIndex = TempCrosswordTable.Columns(intCol + 1).Cells(intNewWordRow).BaseIndex
 
                     ' Square to the right not empty - word cannot be placed vertically at this location
-                    If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then Return False
+                    If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then Return False
 
                 End If
 
@@ -2065,10 +2063,10 @@ StartOver:
             ' Check below the last letter of the new word...
             If intNewWordEndRow < TempCrosswordTable.Rows.Count - 1 Then
 
-                vbCell = TempCrosswordTable.Columns(intCol).Cells(intNewWordEndRow + 1).BaseIndex
+                intCellIndex = TempCrosswordTable.Columns(intCol).Cells(intNewWordEndRow + 1).BaseIndex
 
                 ' Return false if letter below last letter is not empty
-                If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then
+                If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then
                     Return False
                 End If
 
@@ -2099,11 +2097,11 @@ StartOver:
             Dim intChar As Integer = 0
             Dim intCountBefore As Integer = 0
             Dim intCountAfter As Integer = 0
-            Dim vbCell As Integer = 0
+            Dim intCellIndex As Integer = 0
             Dim intNewWordCol As Integer = 0
 
             ' The length of the Word to be placed in Table.Cells
-            Dim vbLen As Integer = objNewCrossword.Characters.Count
+            Dim intLength As Integer = objNewCrossword.Characters.Count
 
             Dim intNewWordStartCol As Integer = 0
             Dim intNewWordEndCol As Integer = 0
@@ -2119,7 +2117,7 @@ StartOver:
             ' Determine the last col of newly placed word based on match col plus 
             ' the number of characters remaining in the new word after the 
             ' character index
-            intNewWordEndCol = intCol + (vbLen - intCharIndex - 1)
+            intNewWordEndCol = intCol + (intLength - intCharIndex - 1)
 
             ' Check if the characters before the crossing letter fit in the table
             If intCountBefore > intCol Then
@@ -2134,11 +2132,11 @@ StartOver:
             ' To the first letter of the word.
             For intChar = intCharIndex - 1 To 0 Step -1
 
-                vbCell = TempCrosswordTable.Rows(intRow).Cells(intNewWordCol).BaseIndex
+                intCellIndex = TempCrosswordTable.Rows(intRow).Cells(intNewWordCol).BaseIndex
 
                 ' Check the new word's cells for match (uses colIndex & rowIndex but
                 ' works since cell numbers run sequentially...
-                If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then
+                If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then
 
                     ' Exit Function if current char square and next char squares are both full 
                     If intChar = intCharIndex - 1 Then
@@ -2146,7 +2144,7 @@ StartOver:
                         Return False
                     Else
                         ' Does the next character match the one already placed?
-                        If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> objNewCrossword.Characters(intChar).Character Then
+                        If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> objNewCrossword.Characters(intChar).Character Then
 
                             ' The words do NOT match at this space...Exit Function
                             Return False
@@ -2160,8 +2158,8 @@ StartOver:
 
                 If intRow <> 0 Then
 
-                    vbCell = TempCrosswordTable.Rows(intRow - 1).Cells(intNewWordCol).BaseIndex
-                    If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then
+                    intCellIndex = TempCrosswordTable.Rows(intRow - 1).Cells(intNewWordCol).BaseIndex
+                    If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then
                         ' The square above this cell is not empty.
                         Return False
                     End If
@@ -2172,8 +2170,8 @@ StartOver:
                 If intRow <> TempCrosswordTable.Rows.Count - 1 Then
 
                     ' Is the cell occupied?
-                    vbCell = TempCrosswordTable.Rows(intRow + 1).Cells(intNewWordCol).BaseIndex
-                    If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then
+                    intCellIndex = TempCrosswordTable.Rows(intRow + 1).Cells(intNewWordCol).BaseIndex
+                    If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then
                         ' The square below this cell is not empty. 
                         Return False
 
@@ -2189,8 +2187,8 @@ StartOver:
             ' Check to the left of the first letter of the new word...
             If intNewWordStartCol <> 0 Then
 
-                vbCell = TempCrosswordTable.Rows(intRow).Cells(intNewWordStartCol - 1).BaseIndex
-                If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then
+                intCellIndex = TempCrosswordTable.Rows(intRow).Cells(intNewWordStartCol - 1).BaseIndex
+                If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then
                     Return False
                 End If
 
@@ -2207,19 +2205,19 @@ StartOver:
             ' Therefore, they act as buffers on both sides of the word placed horizontally
             intNewWordCol = intCol + 1
 
-            For intChar = intCharIndex + 1 To vbLen - 1
+            For intChar = intCharIndex + 1 To intLength - 1
 
-                vbCell = TempCrosswordTable.Rows(intRow).Cells(intNewWordCol).BaseIndex
+                intCellIndex = TempCrosswordTable.Rows(intRow).Cells(intNewWordCol).BaseIndex
 
                 ' Check the new word's cells after match char.
-                If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then
+                If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then
                     ' The square next to the crossing letter is occupied.
                     If intChar = intCharIndex + 1 Then
                         Return False
                     End If
 
                     ' Check that all squares after in the new word match the letters already placed.
-                    If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> objNewCrossword.Characters(intChar).Character Then Return False
+                    If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> objNewCrossword.Characters(intChar).Character Then Return False
 
                 End If
 
@@ -2227,20 +2225,20 @@ StartOver:
 
                 ' Check square above
                 If intRow <> 0 Then
-                    vbCell = TempCrosswordTable.Rows(intRow - 1).Cells(intNewWordCol).BaseIndex
+                    intCellIndex = TempCrosswordTable.Rows(intRow - 1).Cells(intNewWordCol).BaseIndex
                     ' Square above not empty - word cannot be placed horizontally 
                     '   at this location
-                    If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then
+                    If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then
                         Return False
                     End If
                 End If
 
                 ' Check square below
                 If intRow <> TempCrosswordTable.Rows.Count - 1 Then
-                    vbCell = TempCrosswordTable.Rows(intRow + 1).Cells(intNewWordCol).BaseIndex
+                    intCellIndex = TempCrosswordTable.Rows(intRow + 1).Cells(intNewWordCol).BaseIndex
                     ' Square below not empty - word cannot be placed horizontally 
                     '   at this location
-                    If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then Return False
+                    If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then Return False
                 End If
 
                 ' Move the test one column to the right
@@ -2251,10 +2249,10 @@ StartOver:
             ' Check to the right of the last letter of the new word...
             If intNewWordEndCol < TempCrosswordTable.Columns.Count - 1 Then
 
-                vbCell = TempCrosswordTable.Rows(intRow).Cells(intNewWordEndCol + 1).BaseIndex
+                intCellIndex = TempCrosswordTable.Rows(intRow).Cells(intNewWordEndCol + 1).BaseIndex
 
                 ' Returns false if square not empty
-                If TempCrosswordTable.Cells(vbCell).Labels(1).Text <> String.Empty Then
+                If TempCrosswordTable.Cells(intCellIndex).Labels(1).Text <> String.Empty Then
                     Return False
                 End If
 
@@ -2278,14 +2276,14 @@ StartOver:
         Try
 
             Dim intRow As Integer = 0
-            Dim vbCell As Integer = 0
-            Dim vbLen As Integer = 0
-            Dim aText As String = String.Empty
+            Dim intCellIndex As Integer = 0
+            Dim intLength As Integer = 0
+            Dim strLabelText As String = String.Empty
 
-            vbLen = objNewCrossword.Characters.Count
+            intLength = objNewCrossword.Characters.Count
 
             objNewCrossword.Column = intCol
-            For intRow = 0 To vbLen - 1
+            For intRow = 0 To intLength - 1
 
                 objNewCrossword.Characters.Item(intRow).Row = intStartRow + intRow
                 objNewCrossword.Characters.Item(intRow).Column = intCol
@@ -2293,7 +2291,7 @@ StartOver:
                 ' ------------------------------------------------------------
                 ' Identify the cell row and column for the new word character
                 ' ------------------------------------------------------------
-                vbCell = TempCrosswordTable.Columns(intCol).Cells(intStartRow + intRow).BaseIndex
+                intCellIndex = TempCrosswordTable.Columns(intCol).Cells(intStartRow + intRow).BaseIndex
 
                 If intRow = 0 Then
 
@@ -2306,19 +2304,19 @@ StartOver:
                     ' Add Label with crossword number if start of new cross
                     ' ------------------------------------------------------------
 
-                    aText = TempCrosswordTable.Cells(vbCell).Labels(0).Text
-                    If aText <> String.Empty Then
-                        aText = aText & "|" & CCrossword.CrosswordNumber.ToString
+                    strLabelText = TempCrosswordTable.Cells(intCellIndex).Labels(0).Text
+                    If strLabelText <> String.Empty Then
+                        strLabelText = strLabelText & "|" & CCrossword.CrosswordNumber.ToString
                     Else
-                        aText = CCrossword.CrosswordNumber.ToString
+                        strLabelText = CCrossword.CrosswordNumber.ToString
                     End If
 
-                    ' Load Cells into TempVBCrossword based on GridTable Cells
-                    TempCrosswordTable.Cells(vbCell).Labels(0).Text = aText
+                    ' Load Cells into TempCrosswordTable based on GridTable Cells
+                    TempCrosswordTable.Cells(intCellIndex).Labels(0).Text = strLabelText
 
                 End If
-                TempCrosswordTable.Cells(vbCell).Labels(1).Text = objNewCrossword.Characters.Item(intRow).Character
-                TempCrosswordTable.Cells(vbCell).Labels(1).OriginalTextCase = objNewCrossword.Characters.Item(intRow).CharOriginalCase
+                TempCrosswordTable.Cells(intCellIndex).Labels(1).Text = objNewCrossword.Characters.Item(intRow).Character
+                TempCrosswordTable.Cells(intCellIndex).Labels(1).OriginalTextCase = objNewCrossword.Characters.Item(intRow).CharOriginalCase
             Next
             objNewCrossword.Orientation = "down"
             MyCrosswords.Add(objNewCrossword)
@@ -2341,18 +2339,18 @@ StartOver:
         Try
 
             Dim intCol As Integer = 0
-            Dim vbCell As Integer = 0
-            Dim vbLen As Integer = 0
-            Dim aText As String = String.Empty
+            Dim intCellIndex As Integer = 0
+            Dim intLength As Integer = 0
+            Dim strLabelText As String = String.Empty
 
-            vbLen = objNewCrossword.Characters.Count
+            intLength = objNewCrossword.Characters.Count
 
             objNewCrossword.Row = intRow
-            For intCol = 0 To vbLen - 1
+            For intCol = 0 To intLength - 1
                 objNewCrossword.Characters.Item(intCol).Row = intRow
                 objNewCrossword.Characters.Item(intCol).Column = intStartCol + intCol
 
-                vbCell = TempCrosswordTable.Rows(intRow).Cells(intStartCol + intCol).BaseIndex
+                intCellIndex = TempCrosswordTable.Rows(intRow).Cells(intStartCol + intCol).BaseIndex
                 If intCol = 0 Then
                     ' For each of the new Crossword objects increment static 
                     '   intCrosswordNumber (shared variable)
@@ -2361,19 +2359,19 @@ StartOver:
                     ' ------------------------------------------------------------
                     ' Add Label with crossword number if start of new cross
                     ' ------------------------------------------------------------
-                    aText = TempCrosswordTable.Cells(vbCell).Labels(0).Text
-                    If aText <> String.Empty Then
-                        aText = aText & "|" & CCrossword.CrosswordNumber.ToString
+                    strLabelText = TempCrosswordTable.Cells(intCellIndex).Labels(0).Text
+                    If strLabelText <> String.Empty Then
+                        strLabelText = strLabelText & "|" & CCrossword.CrosswordNumber.ToString
                     Else
-                        aText = CCrossword.CrosswordNumber.ToString
+                        strLabelText = CCrossword.CrosswordNumber.ToString
                     End If
 
-                    ' Load Cells into TempVBCrossword based on GridTable Cells
-                    TempCrosswordTable.Cells(vbCell).Labels(0).Text = aText
+                    ' Load Cells into TempCrosswordTable based on GridTable Cells
+                    TempCrosswordTable.Cells(intCellIndex).Labels(0).Text = strLabelText
 
                 End If
-                TempCrosswordTable.Cells(vbCell).Labels(1).Text = objNewCrossword.Characters.Item(intCol).Character
-                TempCrosswordTable.Cells(vbCell).Labels(1).OriginalTextCase = objNewCrossword.Characters.Item(intCol).CharOriginalCase
+                TempCrosswordTable.Cells(intCellIndex).Labels(1).Text = objNewCrossword.Characters.Item(intCol).Character
+                TempCrosswordTable.Cells(intCellIndex).Labels(1).OriginalTextCase = objNewCrossword.Characters.Item(intCol).CharOriginalCase
             Next
             objNewCrossword.Orientation = "across"
             MyCrosswords.Add(objNewCrossword)
@@ -2423,12 +2421,12 @@ StartOver:
 
             Me.LoadCommonActivitySettings(strFilePath)
 
-            Dim objCollectionA As New CDataCollection
+            Dim objSettings As New CDataCollection
             Dim objItem As CDataItem
             Dim objDoc As XPathDocument
             Dim objNav As XPathNavigator
             Dim objIterA, objIterB, objIterC, objIterD, objIterE As XPathNodeIterator
-            Dim objPropertyItem As CWordItem
+            Dim objWordItem As CWordItem
             Dim objReader As System.Xml.XmlTextReader = Nothing
 
             Try
@@ -2457,12 +2455,12 @@ StartOver:
                     Select Case objIterC.Current.Name
                         Case "Name"
                             objItem = New CDataItem
-                            objItem.ItemA = objIterC.Current.Value
+                            objItem.PropertyName = objIterC.Current.Value
                         Case "Type"
-                            objItem.ItemB = objIterC.Current.Value
+                            objItem.PropertyType = objIterC.Current.Value
                         Case "Value"
-                            objItem.ItemC = objIterC.Current.Value
-                            objCollectionA.Add(objItem)
+                            objItem.PropertyValue = objIterC.Current.Value
+                            objSettings.Add(objItem)
                     End Select
 
                     objIterD = objIterC.Current.SelectChildren(XPathNodeType.Element)
@@ -2471,12 +2469,12 @@ StartOver:
                         Select Case objIterD.Current.Name
                             Case "Name"
                                 objItem = New CDataItem
-                                objItem.ItemA = objIterD.Current.Value
+                                objItem.PropertyName = objIterD.Current.Value
                             Case "Type"
-                                objItem.ItemB = objIterD.Current.Value
+                                objItem.PropertyType = objIterD.Current.Value
                             Case "Value"
-                                objItem.ItemC = objIterD.Current.Value
-                                objCollectionA.Add(objItem)
+                                objItem.PropertyValue = objIterD.Current.Value
+                                objSettings.Add(objItem)
                         End Select
 
                         objIterE = objIterD.Current.SelectChildren(XPathNodeType.Element)
@@ -2485,12 +2483,12 @@ StartOver:
                             Select Case objIterE.Current.Name
                                 Case "Name"
                                     objItem = New CDataItem
-                                    objItem.ItemA = objIterE.Current.Value
+                                    objItem.PropertyName = objIterE.Current.Value
                                 Case "Type"
-                                    objItem.ItemB = objIterE.Current.Value
+                                    objItem.PropertyType = objIterE.Current.Value
                                 Case "Value"
-                                    objItem.ItemC = objIterE.Current.Value
-                                    objCollectionA.Add(objItem)
+                                    objItem.PropertyValue = objIterE.Current.Value
+                                    objSettings.Add(objItem)
                             End Select
 
                         Loop
@@ -2502,207 +2500,207 @@ StartOver:
 
             ' If Properties setting exist, load them, otherwise, default
 
-            For Each objItem In objCollectionA
+            For Each objItem In objSettings
 
-                Select Case objItem.ItemA
+                Select Case objItem.PropertyName
 
                     Case "AnswerFont", "ActivityFont"
                         Try
-                            Me.General.ActivityFont = MUtilities.GetShortFontString(objItem.ItemC)
+                            Me.General.ActivityFont = MUtilities.GetShortFontString(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
                     Case "AnswerTextCase", "ActivityTextCase"
                         Try
-                            Me.General.ActivityTextCase = objItem.ItemC
+                            Me.General.ActivityTextCase = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
                     Case "Hints"
                         Try
-                            Me.Hints.Hints = objItem.ItemC
+                            Me.Hints.Hints = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
                     Case "HintColor"
                         Try
-                            Me.Hints.HintColor = MUtilities.GetShortColorString(objItem.ItemC)
+                            Me.Hints.HintColor = MUtilities.GetShortColorString(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
                         ' Numbering Identifier Properties
                     Case "NumbersColor"
                         Try
-                            Me.Numbers.NumbersColor = MUtilities.GetShortColorString(objItem.ItemC)
+                            Me.Numbers.NumbersColor = MUtilities.GetShortColorString(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
                     Case "NumbersFont"
                         Try
-                            Me.Numbers.NumbersFont = MUtilities.GetShortFontString(objItem.ItemC)
+                            Me.Numbers.NumbersFont = MUtilities.GetShortFontString(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
 
                     Case "SquareSize"
                         Try
-                            Me.General.SquareSize = objItem.ItemC
+                            Me.General.SquareSize = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
                     Case "CrosswordColor"
                         Try
-                            Me.General.CrosswordColor = MUtilities.GetShortColorString(objItem.ItemC)
+                            Me.General.CrosswordColor = MUtilities.GetShortColorString(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
 
                     Case "BackgroundColor"
                         Try
-                            Me.General.BackgroundColor = MUtilities.GetShortColorString(objItem.ItemC)
+                            Me.General.BackgroundColor = MUtilities.GetShortColorString(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
                     Case "CrosswordBorder"
                         Try
-                            Me.General.CrosswordBorder = objItem.ItemC
+                            Me.General.CrosswordBorder = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
                     Case "OrphanedSquares"
                         Try
-                            Me.General.OrphanedSquares = MUtilities.GetShortColorString(objItem.ItemC)
+                            Me.General.OrphanedSquares = MUtilities.GetShortColorString(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
                     Case "AllowUnconnected"
                         Try
-                            Me.General.AllowUnconnected = objItem.ItemC
+                            Me.General.AllowUnconnected = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
                     Case "ActivityMaximumWords"
                         Try
-                            Me.General.ActivityMaximumWords = objItem.ItemC
+                            Me.General.ActivityMaximumWords = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
                     Case "AnswerColor"
                         Try
-                            Me.General.AnswerColor = MUtilities.GetShortColorString(objItem.ItemC)
+                            Me.General.AnswerColor = MUtilities.GetShortColorString(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
                     Case "GridColumns"
                         Try
-                            Me.General.GridColumns = CInt(objItem.ItemC)
+                            Me.General.GridColumns = CInt(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
                     Case "GridRows"
                         Try
-                            Me.General.GridRows = CInt(objItem.ItemC)
+                            Me.General.GridRows = CInt(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
                     Case "CluesVisible"
                         Try
-                            Me.Clues.CluesVisible = objItem.ItemC
+                            Me.Clues.CluesVisible = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
                     Case "CluesColor"
                         Try
-                            Me.Clues.CluesColor = MUtilities.GetShortColorString(objItem.ItemC)
+                            Me.Clues.CluesColor = MUtilities.GetShortColorString(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
                     Case "CluesFont"
                         Try
-                            Me.Clues.CluesFont = MUtilities.GetShortFontString(objItem.ItemC)
+                            Me.Clues.CluesFont = MUtilities.GetShortFontString(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
                     Case "CluesHeadingAcross"
                         Try
-                            Me.Clues.Headings.CluesHeadingAcross = objItem.ItemC
+                            Me.Clues.Headings.CluesHeadingAcross = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
                     Case "CluesHeadingDown"
                         Try
-                            Me.Clues.Headings.CluesHeadingDown = objItem.ItemC
+                            Me.Clues.Headings.CluesHeadingDown = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
                     Case "CluesHeadingColor"
                         Try
-                            Me.Clues.Headings.CluesHeadingColor = MUtilities.GetShortColorString(objItem.ItemC)
+                            Me.Clues.Headings.CluesHeadingColor = MUtilities.GetShortColorString(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
                     Case "CluesHeadingFont"
                         Try
-                            Me.Clues.Headings.CluesHeadingFont = MUtilities.GetShortFontString(objItem.ItemC)
+                            Me.Clues.Headings.CluesHeadingFont = MUtilities.GetShortFontString(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
                     Case "WordBankFont"
                         Try
-                            Me.WordBank.WordBankFont = MUtilities.GetShortFontString(objItem.ItemC)
+                            Me.WordBank.WordBankFont = MUtilities.GetShortFontString(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
                     Case "WordBankColor"
                         Try
-                            Me.WordBank.WordBankColor = MUtilities.GetShortColorString(objItem.ItemC)
+                            Me.WordBank.WordBankColor = MUtilities.GetShortColorString(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
                     Case "WordBankVisible"
                         Try
-                            Me.WordBank.WordBankVisible = objItem.ItemC
+                            Me.WordBank.WordBankVisible = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
                     Case "WordBankNumbered"
                         Try
-                            Me.WordBank.WordBankNumbered = objItem.ItemC
+                            Me.WordBank.WordBankNumbered = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
                     Case "WordBankTextCase"
                         Try
-                            Me.WordBank.WordBankTextCase = objItem.ItemC
+                            Me.WordBank.WordBankTextCase = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
                     Case "WordBankWordOrder"
                         Try
-                            Me.WordBank.WordBankWordOrder = objItem.ItemC
+                            Me.WordBank.WordBankWordOrder = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
                     Case "WordBankColumns"
                         Try
-                            Me.WordBank.WordBankColumns = objItem.ItemC
+                            Me.WordBank.WordBankColumns = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
                     Case "WordBankBorderVisible"
                         Try
-                            Me.WordBank.WBBorder.WordBankBorderVisible = objItem.ItemC
+                            Me.WordBank.WBBorder.WordBankBorderVisible = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
                     Case "WordBankBorderColor"
                         Try
-                            Me.WordBank.WBBorder.WordBankBorderColor = MUtilities.GetShortColorString(objItem.ItemC)
+                            Me.WordBank.WBBorder.WordBankBorderColor = MUtilities.GetShortColorString(objItem.PropertyValue)
                         Catch Ex As Exception
                         End Try
 
                     Case "WordBankBorderWidth"
                         Try
-                            Me.WordBank.WBBorder.WordBankBorderWidth = objItem.ItemC
+                            Me.WordBank.WBBorder.WordBankBorderWidth = objItem.PropertyValue
                         Catch Ex As Exception
                         End Try
 
@@ -2725,25 +2723,25 @@ StartOver:
             objIterB = objIterA.Current.SelectChildren(XPathNodeType.Element)
 
             Do While objIterB.MoveNext() = True
-                objPropertyItem = New CWordItem
+                objWordItem = New CWordItem
                 objIterC = objIterB.Current.SelectChildren(XPathNodeType.Element)
                 Do While objIterC.MoveNext = True
                     Select Case objIterC.Current.Name
                         Case "Word"
-                            objPropertyItem.Word = objIterC.Current.Value
+                            objWordItem.Word = objIterC.Current.Value
                         Case "Clue"
-                            objPropertyItem.Clue = objIterC.Current.Value
+                            objWordItem.Clue = objIterC.Current.Value
                         Case "Selected"
-                            objPropertyItem.Selected = Boolean.Parse(objIterC.Current.Value)
+                            objWordItem.Selected = Boolean.Parse(objIterC.Current.Value)
                         Case "Active"
-                            objPropertyItem.Active = Boolean.Parse(objIterC.Current.Value)
+                            objWordItem.Active = Boolean.Parse(objIterC.Current.Value)
                         Case "Placed"
-                            objPropertyItem.Placed = Boolean.Parse(objIterC.Current.Value)
+                            objWordItem.Placed = Boolean.Parse(objIterC.Current.Value)
                         Case "WordNumber"
-                            objPropertyItem.WordNumber = CInt(objIterC.Current.Value)
+                            objWordItem.WordNumber = CInt(objIterC.Current.Value)
                     End Select
                 Loop
-                Me.WordList.Add(objPropertyItem)
+                Me.WordList.Add(objWordItem)
             Loop
 
             ' Get WordListFilePath
@@ -2876,8 +2874,8 @@ StartOver:
 
         Try
 
-            Dim vbRow As Integer
-            Dim vbCol As Integer
+            Dim intCellIndex As Integer
+            Dim intLabelIndex As Integer
             Dim intCrosswordIndex As Integer
             Dim objCell As CCell
             Dim objCrossword As CCrossword
@@ -2885,7 +2883,7 @@ StartOver:
             Dim appProperty As System.Reflection.PropertyInfo
             Dim objItem As CWordItem
 
-            Dim strArray() As Reflection.PropertyInfo = Me.GetType.GetProperties
+            Dim arrProperties() As Reflection.PropertyInfo = Me.GetType.GetProperties
 
             objXMLTextWriter.WriteStartElement("ActivitySettings")
             ' Save document properties in properties node.
@@ -2896,7 +2894,7 @@ StartOver:
             '   and an object array for properties requiring an index or
             '   parameters.
 
-            For Each appProperty In strArray
+            For Each appProperty In arrProperties
 
                 objXMLTextWriter.WriteStartElement("Property")
                 objXMLTextWriter.WriteElementString("Name", appProperty.Name)
@@ -2936,22 +2934,22 @@ StartOver:
                 Exit Sub
             End If
 
-            vbRow = 0
-            vbCol = 0
+            intCellIndex = 0
+            intLabelIndex = 0
 
             objXMLTextWriter.WriteStartElement("ActivityData")
-            vbRow = 0
+            intCellIndex = 0
             For Each objCell In CrosswordTable.Cells
-                objXMLTextWriter.WriteStartElement("Cell" & CStr(vbRow))
-                vbRow = vbRow + 1
-                vbCol = 0
+                objXMLTextWriter.WriteStartElement("Cell" & CStr(intCellIndex))
+                intCellIndex = intCellIndex + 1
+                intLabelIndex = 0
                 For Each objLabel In objCell.Labels
-                    objXMLTextWriter.WriteStartElement("Label" & CStr(vbCol))
+                    objXMLTextWriter.WriteStartElement("Label" & CStr(intLabelIndex))
                     objXMLTextWriter.WriteElementString("Text", objLabel.Text)
                     objXMLTextWriter.WriteElementString("Original", objLabel.OriginalTextCase)
                     objXMLTextWriter.WriteElementString("State", objLabel.Blank.ToString)
                     objXMLTextWriter.WriteEndElement()
-                    vbCol = vbCol + 1
+                    intLabelIndex = intLabelIndex + 1
                 Next
                 objXMLTextWriter.WriteEndElement()
             Next
@@ -3266,21 +3264,21 @@ StartOver:
             MUtilities.CatchFontError()
 
             ' Resize activity font size along with square size
-            Dim F As New Font(Me.General.MyActivityFont.Name, e.Size, _
+            Dim objFont As New Font(Me.General.MyActivityFont.Name, e.Size, _
                 Me.General.MyActivityFont.Style)
             Me.LoadingProperties = True
 
-            strShortString = MUtilities.GetShortStringFromFont(F)
+            strShortString = MUtilities.GetShortStringFromFont(objFont)
             Me.General.ActivityFont = strShortString
 
             Dim intNewFontSize As Integer = CInt(e.Size * 0.6)
             Dim sngNewFontSize As Single = CSng(intNewFontSize)
 
             ' Resize numbers font size along with square size
-            F = New Font(Me.Numbers.MyNumbersFont.Name, sngNewFontSize, _
+            objFont = New Font(Me.Numbers.MyNumbersFont.Name, sngNewFontSize, _
                 Me.Numbers.MyNumbersFont.Style)
 
-            strShortString = MUtilities.GetShortStringFromFont(F)
+            strShortString = MUtilities.GetShortStringFromFont(objFont)
             Me.Numbers.NumbersFont = strShortString
 
             Me.LoadingProperties = False

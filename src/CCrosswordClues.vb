@@ -414,7 +414,7 @@ Public Class CCrosswordClues
             Dim blnAddPage As Boolean
             Dim intTables As Integer
             Dim intIndex As Integer
-            Dim intIndex2 As Integer
+            Dim intPageIndex As Integer
             Dim intStartTable As Integer
             Dim objCell As CCell
             Dim objCells As CCellCollection
@@ -427,7 +427,7 @@ Public Class CCrosswordClues
             Dim sngRemainder As Single
             Dim sngAddPageDelta As Single
 
-            intIndex2 = 0
+            intPageIndex = 0
             sngTop = 0
             sngHeight = 0
             sngRemainder = 0
@@ -460,7 +460,7 @@ Public Class CCrosswordClues
 			objTableTemp = Me.Tables(intTables)
 			sngTop = objTableTemp.Top
 			sngHeight = objTableTemp.Height
-			intIndex2 = 0
+			intPageIndex = 0
             For Each objCell In objCells
 
                 ' This keeps the heading with the next row. If the heading plus the first clue's
@@ -474,11 +474,11 @@ Public Class CCrosswordClues
                         If objCells.Count > 1 Then
                             sngAddPageDelta = objCells.Item(1).Labels.Item(1).Height
                             If sngHeight < objCell.Height + sngAddPageDelta Then
-                                intIndex2 += 1
+                                intPageIndex += 1
                                 objParent.AddNewPage()
-                                ' intIndex2 counts the pages added so far and serves as the index
+                                ' intPageIndex counts the pages added so far and serves as the index
                                 ' of the page just added.
-                                objWorkAreaTemp = objParent.Pages(intIndex2).WorkArea
+                                objWorkAreaTemp = objParent.Pages(intPageIndex).WorkArea
                                 objTable = New CTable
                                 objTable.Width = objWorkAreaTemp.Width
                                 objTable.Left = objWorkAreaTemp.Left
@@ -500,9 +500,9 @@ Public Class CCrosswordClues
                 'Check to see if clue fits in this table
                 'Add new page if necessary
                 If sngHeight < objCell.Height Then
-					intIndex2 += 1
+					intPageIndex += 1
 					objParent.AddNewPage()
-					objWorkAreaTemp = objParent.Pages(intIndex2).WorkArea
+					objWorkAreaTemp = objParent.Pages(intPageIndex).WorkArea
 					objTable = New CTable
 					objTable.Width = objWorkAreaTemp.Width
 					objTable.Left = objWorkAreaTemp.Left
@@ -541,11 +541,11 @@ Public Class CCrosswordClues
             End If
             ' The second column starts in the same table as the first one, which is after any page
             ' added for the heading.
-            intIndex2 = intStartTable
+            intPageIndex = intStartTable
             intIndex = 0
 
             'Get next table
-			objTableTemp = Me.Tables(intIndex2)
+			objTableTemp = Me.Tables(intPageIndex)
 			sngTop = objTableTemp.Top
 			sngHeight = objTableTemp.Height
 
@@ -557,10 +557,10 @@ Public Class CCrosswordClues
 				If sngHeight < objCell.Height Then
 					' This column can break at other clues than the first one, so it adds a page
 					' when it runs past the tables the first pass made.
-					intIndex2 += 1
-					If intIndex2 = Me.Tables.Count Then
+					intPageIndex += 1
+					If intPageIndex = Me.Tables.Count Then
 						objParent.AddNewPage()
-						objWorkAreaTemp = objParent.Pages(intIndex2).WorkArea
+						objWorkAreaTemp = objParent.Pages(intPageIndex).WorkArea
 						objTable = New CTable
 						objTable.Width = objWorkAreaTemp.Width
 						objTable.Left = objWorkAreaTemp.Left
@@ -568,7 +568,7 @@ Public Class CCrosswordClues
 						objTable.Height = objWorkAreaTemp.Height
 						Me.Tables.Add(objTable)
 					End If
-					objTableTemp = Me.Tables(intIndex2)
+					objTableTemp = Me.Tables(intPageIndex)
 					sngTop = objTableTemp.Top
 					sngHeight = objTableTemp.Height
 				End If

@@ -73,33 +73,33 @@ End Class
 ''' </summary>
 Public Class CDataItem
 
-    Private _itemA As String = String.Empty
-    Public Property ItemA() As String
+    Private _propertyName As String = String.Empty
+    Public Property PropertyName() As String
         Get
-            Return _itemA
+            Return _propertyName
         End Get
         Set(ByVal Value As String)
-            _itemA = Value
+            _propertyName = Value
         End Set
     End Property
 
-    Private _itemB As String = String.Empty
-    Public Property ItemB() As String
+    Private _propertyType As String = String.Empty
+    Public Property PropertyType() As String
         Get
-            Return _itemB
+            Return _propertyType
         End Get
         Set(ByVal Value As String)
-            _itemB = Value
+            _propertyType = Value
         End Set
     End Property
 
-    Private _itemC As String = String.Empty
-    Public Property ItemC() As String
+    Private _propertyValue As String = String.Empty
+    Public Property PropertyValue() As String
         Get
-            Return _itemC
+            Return _propertyValue
         End Get
         Set(ByVal Value As String)
-            _itemC = Value
+            _propertyValue = Value
         End Set
     End Property
 End Class
