@@ -1,4 +1,4 @@
-''' <summary>Issue 2: new crossword, making it from a word list, options, answer key, pages, close.</summary>
+''' <summary>New crossword, making it from a word list, options, answer key, pages, close.</summary>
 Public Class CrosswordTests
     Inherits ProgramTest
 

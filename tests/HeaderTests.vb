@@ -1,4 +1,4 @@
-''' <summary>Issue 6: title and instructions in the first page's header, quotation in the footer.</summary>
+''' <summary>Title and instructions in the first page's header, quotation in the footer.</summary>
 Public Class HeaderTests
     Inherits ProgramTest
 

@@ -1,6 +1,6 @@
 Imports System.Drawing.Printing
 
-''' <summary>Issue 4: print preview and printing every page (a PDF printer stands in for the device).</summary>
+''' <summary>Print preview and printing every page (a PDF printer stands in for the device).</summary>
 Public Class PrintTests
     Inherits ProgramTest
 

@@ -1,4 +1,4 @@
-''' <summary>Issues 2 and 7: the evaluation dialog at start and the buy-now reminder on close.</summary>
+''' <summary>The evaluation dialog at start and the buy-now reminder on close.</summary>
 Public Class StartTests
     Inherits ProgramTest
 

@@ -1,4 +1,4 @@
-''' <summary>Issue 5: a new crossword from the wizard.</summary>
+''' <summary>A new crossword from the wizard.</summary>
 Public Class WizardTests
     Inherits ProgramTest
 
