@@ -2774,7 +2774,7 @@ StartOver:
             Dim objLabel As CLabel
             Dim objCrosswords As CCrosswordsCollection
             Dim objCrossword As CCrossword
-            Dim strTitle As String
+            Dim strElementName As String
             Dim objIterA, objIterB, objIterC, objIterD As XPathNodeIterator
             Dim objReader As System.Xml.XmlTextReader = Nothing
 
@@ -2806,14 +2806,14 @@ StartOver:
                 objIterB = objIterA.Current.SelectChildren(XPathNodeType.Element)
                 Do While objIterB.MoveNext() = True
 
-                    strTitle = objIterB.Current.Name.ToString
-                    objCell = CrosswordTable.Cells(Integer.Parse(strTitle.Substring(4)))
+                    strElementName = objIterB.Current.Name
+                    objCell = CrosswordTable.Cells(Integer.Parse(strElementName.Substring(4)))
 
                     objIterC = objIterB.Current.SelectChildren(XPathNodeType.Element)
                     Do While objIterC.MoveNext() = True
 
-                        strTitle = objIterC.Current.Name.ToString
-                        objLabel = objCell.Labels(Integer.Parse(strTitle.Substring(5)))
+                        strElementName = objIterC.Current.Name
+                        objLabel = objCell.Labels(Integer.Parse(strElementName.Substring(5)))
 
                         objIterD = objIterC.Current.SelectChildren(XPathNodeType.Element)
                         Do While objIterD.MoveNext() = True
@@ -2960,8 +2960,8 @@ StartOver:
             objXMLTextWriter.WriteStartElement("Crosswords")
             For Each objCrossword In MyCrosswords
                 objXMLTextWriter.WriteStartElement("Crossword" & CStr(intCrosswordIndex))
-                objXMLTextWriter.WriteElementString("Word", objCrossword.Word.ToString)
-                objXMLTextWriter.WriteElementString("Clue", objCrossword.Clue.ToString)
+                objXMLTextWriter.WriteElementString("Word", objCrossword.Word)
+                objXMLTextWriter.WriteElementString("Clue", objCrossword.Clue)
                 objXMLTextWriter.WriteElementString("Orientation", objCrossword.Orientation.ToString)
                 objXMLTextWriter.WriteElementString("IndexNumber", objCrossword.IndexNumber.ToString)
                 objXMLTextWriter.WriteEndElement()

@@ -11,7 +11,6 @@ Public Class CCrosswordProperties
     Inherits CPropertiesBase
 
     Private m_strModuleName As String = "CCrosswordProperties"
-    Private _activityPages As String = "1"
     Private _activityMaximumWords As String = "25"
 	Private _activityFont As String = MUtilities.GetDefaultWorksheetFontString(12)
 	Private _myActivityFont As Font = MUtilities.GetDefaultWorksheetFont(12)

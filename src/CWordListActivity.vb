@@ -95,7 +95,7 @@ Public Class CWordListActivity
                     ' Labels are numbered from 1, so the third word shows as "3. " followed by
                     ' the word.
                     strWordListItem = intWordCounter.ToString + ". " + item.Word
-                    Display.CheckedListBox.Items.Add(strWordListItem.ToString)
+                    Display.CheckedListBox.Items.Add(strWordListItem)
                     If item.Selected Then
                         ' intTotalWords is the index of the row just added, but only if the
                         ' list box started out empty.

@@ -26,7 +26,6 @@ Public Class FTextEditor
         End Set
     End Property
 
-    Private m_blnOK As Boolean
 
     Private Sub SetupHelp()
         Try
